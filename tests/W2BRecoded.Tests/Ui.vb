@@ -1,0 +1,78 @@
+' Test helper: runs test code on one Windows Forms thread, where the program's default form
+' instances (My.Forms) live, and answers the message boxes and file dialogs that the code opens.
+Public Module Ui
+    Private Host As Form
+    Public ReadOnly Shown As New List(Of String)
+    Public ReadOnly Answers As New Queue(Of DialogResult)
+    Public SaveAs As String = Nothing
+
+    Public Sub Run(ByVal body As Action)
+        If Host Is Nothing Then
+            Dim ready As New Threading.ManualResetEvent(False)
+            Dim t As New Threading.Thread(Sub()
+                                              Host = New Form With {.ShowInTaskbar = False}
+                                              Dim h = Host.Handle
+                                              Dim answerer As New Timer With {.Interval = 100, .Enabled = True}
+                                              AddHandler answerer.Tick, AddressOf AnswerDialogs
+                                              ready.Set()
+                                              Application.Run()
+                                          End Sub)
+            t.SetApartmentState(Threading.ApartmentState.STA)
+            t.IsBackground = True
+            t.Start()
+            ready.WaitOne()
+        End If
+        Dim err As Exception = Nothing
+        Host.Invoke(Sub()
+                        Try
+                            body()
+                        Catch ex As Exception
+                            err = ex
+                        End Try
+                    End Sub)
+        If err IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(err).Throw()
+    End Sub
+
+    ' A new Main window as the program starts it (default instance, Load and Shown run), with a
+    ' fresh settings folder that holds the given config.ini and series.w2b.
+    Public Function NewMain(Optional ByVal config As String = Nothing, Optional ByVal series As String = Nothing) As Main
+        W2BRecoded.My.MyProject.Forms.Main = Nothing
+        Shown.Clear()
+        Answers.Clear()
+        Vars.AppDataPath = Path.Combine(Path.GetTempPath, "w2b-test-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(Vars.AppDataPath)
+        If config IsNot Nothing Then File.WriteAllText(Path.Combine(Vars.AppDataPath, "config.ini"), config)
+        If series IsNot Nothing Then File.WriteAllText(Path.Combine(Vars.AppDataPath, "series.w2b"), series)
+        Vars.PicDestPath = Nothing
+        Vars.BetrCode = ""
+        Vars.UseBetrCode = False
+        Vars.UseHtmlUpdateMsg = False
+        Vars.ChosenCamBefore = Nothing
+        Dim m = W2BRecoded.My.MyProject.Forms.Main
+        m.Show()
+        Assert.True(WaitFor(Function() m.Text.StartsWith("W2B - Webcam to Background")), "Main_Shown did not finish: " & String.Join(" | ", Shown))
+        Return m
+    End Function
+
+    ' Pumps messages until the condition holds, so background workers can report back.
+    Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 15) As Boolean
+        Dim until = Date.Now.AddSeconds(seconds)
+        Do Until condition()
+            If Date.Now > until Then Return False
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return True
+    End Function
+
+    Private Sub AnswerDialogs(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            If Not f.Modal Then Continue For
+            Dim textField = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            If textField IsNot Nothing Then
+                Shown.Add(f.Text & ": " & CStr(textField.GetValue(f)))
+                f.DialogResult = If(Answers.Count > 0, Answers.Dequeue, DialogResult.OK)
+            End If
+        Next
+    End Sub
+End Module
