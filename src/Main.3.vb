@@ -385,7 +385,7 @@ Partial Public Class Main
                 HttpCount = 1
             End If
 
-            If Turl.Text.Contains("https") Then
+            If Not Turl.Text.Contains("https") Then
                 HttpCount = CType(HttpCount + 1, Byte)
             End If
 
