@@ -38,6 +38,7 @@ Partial Public Class Main
 
     Public Sub New()
         InitializeComponent()
+        AddHandler My.Computer.Network.NetworkAvailabilityChanged, Sub(s, e) RaiseEvent NetworkAvailabilityChanged(s, e)
     End Sub
 
 
