@@ -4,7 +4,8 @@ Public Module Ui
     Private Host As Form
     Public ReadOnly Shown As New List(Of String)
     Public ReadOnly Answers As New Queue(Of DialogResult)
-    Public SaveAs As String = Nothing
+    ' The path typed into the next file dialog; Nothing cancels it.
+    Public FileAnswer As String = Nothing
 
     Public Sub Run(ByVal body As Action)
         If Host Is Nothing Then
@@ -39,6 +40,7 @@ Public Module Ui
         W2BRecoded.My.MyProject.Forms.Main = Nothing
         Shown.Clear()
         Answers.Clear()
+        FileAnswer = Nothing
         Vars.AppDataPath = Path.Combine(Path.GetTempPath, "w2b-test-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(Vars.AppDataPath)
         If config IsNot Nothing Then File.WriteAllText(Path.Combine(Vars.AppDataPath, "config.ini"), config)
@@ -53,6 +55,13 @@ Public Module Ui
         Assert.True(WaitFor(Function() m.Text.StartsWith("W2B - Webcam to Background")), "Main_Shown did not finish: " & String.Join(" | ", Shown))
         Return m
     End Function
+
+    ' The server stand-in that tests/run.sh started, and its settings file (read at each request).
+    Public ReadOnly Server As String = Environment.GetEnvironmentVariable("W2B_SERVER")
+
+    Public Sub ServerIni(ByVal settings As String)
+        File.WriteAllText(Path.Combine(Environment.GetEnvironmentVariable("W2B_SERVER_DATA"), "server.ini"), settings)
+    End Sub
 
     ' Pumps messages until the condition holds, so background workers can report back.
     Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 15) As Boolean
@@ -72,6 +81,19 @@ Public Module Ui
             If textField IsNot Nothing Then
                 Shown.Add(f.Text & ": " & CStr(textField.GetValue(f)))
                 f.DialogResult = If(Answers.Count > 0, Answers.Dequeue, DialogResult.OK)
+            End If
+            Dim owner = f.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            If owner IsNot Nothing AndAlso TypeOf owner.GetValue(f) Is FileDialog Then
+                Dim dialog = owner.GetValue(f)
+                Dim field = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
+                Shown.Add(f.Text & ": " & FileAnswer)
+                If FileAnswer Is Nothing Then
+                    DirectCast(field("cancelButton"), Button).PerformClick()
+                Else
+                    DirectCast(field("fileNameComboBox"), ComboBox).Text = FileAnswer
+                    FileAnswer = Nothing
+                    DirectCast(field("openSaveButton"), Button).PerformClick()
+                End If
             End If
         Next
     End Sub
