@@ -37,7 +37,18 @@ Public Module Ui
     ' A new Main window as the program starts it (default instance, Load and Shown run), with a
     ' fresh settings folder that holds the given config.ini and series.w2b.
     Public Function NewMain(Optional ByVal config As String = Nothing, Optional ByVal series As String = Nothing) As Main
-        W2BRecoded.My.MyProject.Forms.Main = Nothing
+        With W2BRecoded.My.MyProject.Forms
+            .CamInfoForm = Nothing
+            .CamSearch = Nothing
+            .LiveWebcam = Nothing
+            .NewCam = Nothing
+            .CamProb = Nothing
+            .Main = Nothing
+        End With
+        Vars.CamInfoShown = False
+        Vars.CamSearchShown = False
+        Vars.WebCamStrings = New String(7) {}
+        ServerIni("")
         Shown.Clear()
         Answers.Clear()
         FileAnswer = Nothing
