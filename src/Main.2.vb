@@ -313,7 +313,8 @@ Partial Public Class Main
                             Exit Sub
                         End If
                         NewVersUpdatePath = FileSaveDialog.FileName
-                        If NewVersUpdatePath.Contains(System.Environment.GetFolderPath(Environment.SpecialFolder.System)) Then NewVersUpdatePath = NewVersUpdatePath.Replace(System.Environment.GetFolderPath(Environment.SpecialFolder.System), System.Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
+                        ' Off Windows there is no System folder: GetFolderPath gives "", which Replace refuses.
+                        If System.Environment.GetFolderPath(Environment.SpecialFolder.System) <> "" AndAlso NewVersUpdatePath.Contains(System.Environment.GetFolderPath(Environment.SpecialFolder.System)) Then NewVersUpdatePath = NewVersUpdatePath.Replace(System.Environment.GetFolderPath(Environment.SpecialFolder.System), System.Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
                     Loop While Not System.Windows.Forms.Application.ExecutablePath.ToLower <> NewVersUpdatePath.ToLower
 
                     If NewVersUpdatePath.Contains(".exe") = False And NewVersUpdatePath.Contains(".EXE") = False Then
