@@ -15,16 +15,16 @@ mkdir -p "$work/home/.mono/registry/CurrentUser/software/microsoft/windows/curre
 port=${W2B_TEST_PORT:-8091}
 (cd "$work/server" && exec mono "$OLDPWD/stubs/W2BServer/bin/Release/net48/W2BServer.exe" $port "$work/server" > "$work/server.log" 2>&1) &
 server=$!
-trap 'kill $server 2>/dev/null; rm -rf "$work"' EXIT
+trap 'kill $server 2>/dev/null; cp "$work/result.txt" /tmp/last-result.txt 2>/dev/null; rm -rf "$work"' EXIT
 sleep 2
 set +e
 HOME="$work/home" MONO_IOMAP=all W2B_SERVER=http://127.0.0.1:$port/ W2B_SERVER_DATA="$work/server" \
-  xvfb-run -a -s "-screen 0 1280x800x24" mono "$runner" tests/W2BRecoded.Tests/bin/Release/net48/W2BRecoded.Tests.dll -parallel none -noshadow 2>&1 | tee "$work/result.txt" | grep -v "^  at \|ThreadAbortException"
+  xvfb-run -a -s "-screen 0 1280x800x24" mono "$runner" tests/W2BRecoded.Tests/bin/Release/net48/W2BRecoded.Tests.dll -parallel none -noappdomain 2>&1 | tee "$work/result.txt" | grep -v "^  at \|ThreadAbortException"
 rc=${PIPESTATUS[0]}
 line=$(grep -E "Total: [0-9]+" "$work/result.txt" | tail -1)
 count() { echo "$line" | sed -nE "s/.*$1: ([0-9]+).*/\1/p"; }
 total=$(count Total); errors=$(count Errors); failed=$(count Failed); skipped=$(count Skipped)
 failed=$(( ${errors:-0} + ${failed:-0} ))
-[ -n "$line" ] || failed=1
-echo "$(( ${total:-0} - failed - ${skipped:-0} )) passed, $failed failed"
+[ -n "$line" ] || { total=1; failed=1; }
+echo "$(( total - failed - ${skipped:-0} )) passed, $failed failed"
 exit $rc
