@@ -508,6 +508,9 @@ Partial Public Class Main
                         Exit Sub
                     End Try
                 End Try
+            Else
+                ' No reply and no cache: the features stay as they are, as with a cache that can't be read.
+                Exit Sub
             End If
         End Try
         Dim SRAWmodulesSplitNr1() As String = SRAWmodules.Split(";")
