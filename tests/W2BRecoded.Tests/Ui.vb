@@ -38,6 +38,8 @@ Public Module Ui
     ' fresh settings folder that holds the given config.ini and series.w2b.
     Public Function NewMain(Optional ByVal config As String = Nothing, Optional ByVal series As String = Nothing) As Main
         With W2BRecoded.My.MyProject.Forms
+            ' Mono doesn't dispose a form's tray icon with the form; a left one crashes the run's end.
+            If .m_Main IsNot Nothing Then .m_Main.TaskIcon.Dispose()
             .CamInfoForm = Nothing
             .CamSearch = Nothing
             .LiveWebcam = Nothing
