@@ -32,12 +32,13 @@ Public Class MainTabTests
         Return File.Exists(m.TxtDwlFolder.Text)
     End Function
 
-    ' The VB runtime's Network object (My.Computer.Network) raising NetworkAvailabilityChanged;
-    ' Mono's runtime keeps the handlers in a plain field and never raises it itself.
+    ' The VB runtime's Network object (My.Computer.Network) raising NetworkAvailabilityChanged to
+    ' this Main (the earlier tests' Mains are still subscribed); Mono's runtime keeps the handlers in
+    ' a plain field and never raises it itself.
     Private Shared Sub RaiseNetworkAvailabilityChanged(m As Main)
         Dim net = W2BRecoded.My.MyProject.Computer.Network
         Dim handlers = DirectCast(GetType(Microsoft.VisualBasic.Devices.Network).GetField("NetworkAvailabilityChangedEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(net), Microsoft.VisualBasic.Devices.NetworkAvailableEventHandler)
-        handlers.Invoke(net, New Microsoft.VisualBasic.Devices.NetworkAvailableEventArgs(True))
+        handlers.GetInvocationList.Single(Function(h) h.Target Is m).DynamicInvoke(net, New Microsoft.VisualBasic.Devices.NetworkAvailableEventArgs(True))
         Assert.True(Ui.WaitFor(Function() Not m.Pinger.IsBusy))
     End Sub
 
