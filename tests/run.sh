@@ -5,7 +5,7 @@ set -e
 cd "$(dirname "$0")/.."
 need=""
 command -v mono >/dev/null || need="$need mono-complete"
-command -v xvfb-run >/dev/null || need="$need xvfb"
+command -v xvfb-run >/dev/null && command -v xauth >/dev/null || need="$need xvfb xauth"
 if [ -n "$need" ]; then apt-get update && DEBIAN_FRONTEND=noninteractive apt-get install -y $need; fi
 dotnet build stubs/W2BServer -c Release
 dotnet build tests/W2BRecoded.Tests -c Release
@@ -15,7 +15,7 @@ mkdir -p "$work/home/.mono/registry/CurrentUser/software/microsoft/windows/curre
 port=${W2B_TEST_PORT:-8091}
 (cd "$work/server" && exec mono "$OLDPWD/stubs/W2BServer/bin/Release/net48/W2BServer.exe" $port "$work/server" > "$work/server.log" 2>&1) &
 server=$!
-trap 'kill $server 2>/dev/null; cp "$work/result.txt" /tmp/last-result.txt 2>/dev/null; rm -rf "$work"' EXIT
+trap 'kill $server 2>/dev/null; rm -rf "$work"' EXIT
 sleep 2
 set +e
 HOME="$work/home" MONO_IOMAP=all W2B_SERVER=http://127.0.0.1:$port/ W2B_SERVER_DATA="$work/server" \
