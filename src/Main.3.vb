@@ -304,6 +304,7 @@ Partial Public Class Main
 
                 'Soll w2b versteckt starten?
                 If bStHide AndAlso NetworkAv Then
+                    CheckSettings(False)
                     DisableGUI()
                     SettingsPanel.Enabled = False
                     RunChBgWorker()

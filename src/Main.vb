@@ -175,6 +175,8 @@ Partial Public Class Main
         Else
             ' Here AuthCheck follows the checkbox without checking that a name or password exists.
             Vars.AuthCheck = Cauth.Checked
+            Vars.AuthUsername = Tname.Text
+            Vars.AuthPassword = Tpw.Text
         End If
 
         CheckSettings = Fehler

@@ -95,9 +95,9 @@ Public Class MainTabTests
         Directory.CreateDirectory(dir)
         File.WriteAllText(config, "dwlfolder=" & pic)
         Dim exe = Path.Combine(Path.GetDirectoryName(GetType(MainTabTests).Assembly.Location), "W2BRecoded.exe")
-        Dim p = Process.Start(New ProcessStartInfo("mono", """" & exe & """ /url " & Cam & "alex.jpg /intv 7 /hide /noupdate") With {.UseShellExecute = False})
+        Dim p = Process.Start(New ProcessStartInfo("mono", """" & exe & """ /url " & Cam & "privat.jpg /intv 7 /user w2b /pw geheim /hide /noupdate") With {.UseShellExecute = False})
         Try
-            ' Only a hidden start fetches at once, and then every 7 seconds (not the default 60).
+            ' Only a hidden start fetches at once, with the login, and then every 7 seconds (not 60).
             Assert.True(Threading.SpinWait.SpinUntil(Function() File.Exists(pic), 30000))
             Dim first = File.GetLastWriteTimeUtc(pic)
             Assert.True(Threading.SpinWait.SpinUntil(Function() File.Exists(pic) AndAlso File.GetLastWriteTimeUtc(pic) > first, 12000))
