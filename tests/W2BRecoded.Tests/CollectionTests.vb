@@ -12,20 +12,6 @@ Public Class CollectionTests
         Return W2BRecoded.My.MyProject.Forms
     End Function
 
-    ' Starts Main again on the same settings folder, as the next program start would.
-    Private Shared Function Reopen() As Main
-        Forms.Main = Nothing
-        Dim m = Forms.Main
-        m.Show()
-        Assert.True(Ui.WaitFor(Function() m.Text.StartsWith("W2B - Webcam to Background")), "Main_Shown did not finish: " & String.Join(" | ", Ui.Shown))
-        Return m
-    End Function
-
-    ' Raises a control's event the way Windows Forms does, through its protected On... method.
-    Private Shared Sub Raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
-        c.GetType.GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {e.GetType}, Nothing).Invoke(c, {e})
-    End Sub
-
     Private Shared Sub AssertFeaturesOff(ByVal m As Main)
         Assert.False(m.TxtBetrCode.Enabled)
         Assert.Equal("", m.TxtBetrCode.Text)
@@ -41,7 +27,7 @@ Public Class CollectionTests
                    Assert.True(Vars.UseBetrCode)
                    Assert.True(m.NaechsteWebcamToolStripMenuItem.Available)
                    Ui.ServerIni("opcode=false" & vbLf & "man_next_wbcm=false" & vbLf & "update_msg_is_html=true")
-                   m = Reopen()
+                   m = Ui.ShowMain()
                    AssertFeaturesOff(m)
                    Dim cache = File.ReadAllText(Path.Combine(Vars.AppDataPath, "fts.w2b"))
                    Assert.DoesNotContain("opcode", cache)
@@ -51,7 +37,7 @@ Public Class CollectionTests
                    Dim link = Vars.GSON_Weblinks(3)
                    Try
                        Vars.GSON_Weblinks(3) = Dead & "gson/app"
-                       m = Reopen()
+                       m = Ui.ShowMain()
                        AssertFeaturesOff(m)
                        Assert.Equal(cache, File.ReadAllText(Path.Combine(Vars.AppDataPath, "fts.w2b")))
                        Assert.Empty(Ui.Shown)
@@ -131,7 +117,7 @@ Public Class CollectionTests
                    Assert.Equal("5", f.MinIntDisp.Text)
                    Assert.True(f.BetrLogo.Visible)
                    Assert.NotNull(f.BetrLogo.Image)
-                   Raise(m.Cams, "OnDoubleClick", EventArgs.Empty)
+                   Ui.Raise(m.Cams, "OnDoubleClick", EventArgs.Empty)
                    Assert.Equal(Alex, m.Turl.Text)
                    Assert.Equal(Alex, Vars.ChosenCamBefore)
                    Assert.Equal(0, m.Tabs.SelectedIndex)
@@ -215,13 +201,13 @@ Public Class CollectionTests
                    s.Cland.SelectedIndex = 0
                    s.Ccountry.SelectedIndex = 0
                    s.Tsearch.Text = "HAFEN"
-                   Raise(s.Tsearch, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                   Ui.Raise(s.Tsearch, "OnKeyDown", New KeyEventArgs(Keys.Enter))
                    Assert.Equal("Deutschland, Hamburg, Hafen", Assert.Single(s.Cams.Items))
                    s.Cams.SelectedIndex = 0
                    Assert.Equal(640, s.Preview.Image.Width)
                    Assert.Same(s.Preview.Image, m.Preview.Image)
                    Assert.Equal(1, m.Cams.SelectedIndex)
-                   Raise(s.Cams, "OnDoubleClick", EventArgs.Empty)
+                   Ui.Raise(s.Cams, "OnDoubleClick", EventArgs.Empty)
                    Assert.Equal(Hafen, m.Turl.Text)
                    Assert.Equal(0, m.Tabs.SelectedIndex)
                    Assert.False(Vars.CamSearchShown)
@@ -245,7 +231,7 @@ Public Class CollectionTests
                    m.Cams.SelectedIndex = 0
                    m.WbcmSamDetailsBtn.PerformClick()
                    Dim f = Forms.CamInfoForm
-                   Raise(f.LiveView, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.LiveView.Links(0)))
+                   Ui.Raise(f.LiveView, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.LiveView.Links(0)))
                    l = Forms.LiveWebcam
                    Assert.True(Ui.WaitFor(Function() l.Text = "W2B - Live Webcam: Deutschland, Berlin, Alexanderplatz"))
                    Assert.Equal(640, l.BackgroundImage.Width)

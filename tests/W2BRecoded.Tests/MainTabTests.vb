@@ -24,7 +24,7 @@ Public Class MainTabTests
 
     ' The next ChBg run, started as the AktTimer's tick starts it.
     Private Shared Sub Tick(m As Main)
-        GetType(Timer).GetMethod("OnTick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(m.AktTimer, {EventArgs.Empty})
+        Ui.Raise(m.AktTimer, "OnTick", EventArgs.Empty)
         Assert.True(Ui.WaitFor(Function() Not m.ChBg.IsBusy))
     End Sub
 

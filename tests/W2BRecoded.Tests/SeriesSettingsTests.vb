@@ -39,7 +39,7 @@ Public Class SeriesSettingsTests
 
     ' The Delete key in the series list (KeyDown is raised only by the protected OnKeyDown).
     Private Shared Sub PressDelete(ByVal m As Main)
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(m.WbCaReihe, {New KeyEventArgs(Keys.Delete)})
+        Ui.Raise(m.WbCaReihe, "OnKeyDown", New KeyEventArgs(Keys.Delete))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

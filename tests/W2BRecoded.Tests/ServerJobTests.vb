@@ -4,13 +4,8 @@ Public Class ServerJobTests
 
     Private Shared ReadOnly Data As String = Environment.GetEnvironmentVariable("W2B_SERVER_DATA")
 
-    ' Raises a protected On... event method of a control, as the UI does on a click or focus change.
-    Private Shared Sub Raise(ByVal control As Control, ByVal method As String, ByVal e As EventArgs)
-        control.GetType.GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {e})
-    End Sub
-
     Private Shared Sub ClickLink(ByVal link As LinkLabel)
-        Raise(link, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(link.Links(0)))
+        Ui.Raise(link, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(link.Links(0)))
     End Sub
 
     ' The lines the server stand-in keeps in DATADIR/name.
@@ -214,7 +209,7 @@ Public Class ServerJobTests
                    n.TxtWbcmHp.Text = "http://example.org/extra"
                    n.TxtWbcmInfos.Text = "Blick & Wetter"
                    n.TxtWbcmAddr.Text = Ui.Server.Substring(7) & "cams/extra.jpg"
-                   Raise(n.TxtWbcmAddr, "OnLostFocus", EventArgs.Empty)
+                   Ui.Raise(n.TxtWbcmAddr, "OnLostFocus", EventArgs.Empty)
                    Assert.Equal(Ui.Server & "cams/extra.jpg", n.TxtWbcmAddr.Text)
                    Assert.NotNull(n.PreviewBox.Image)
                    n.Button1.PerformClick()
@@ -237,19 +232,19 @@ Public Class ServerJobTests
                    n.TxtWbcmName.Text = "Extra"
                    n.TxtWbcmHp.Text = "http://example.org/extra"
                    n.TxtWbcmAddr.Text = Ui.Server & "cams/extra.jpg"
-                   Raise(n.TxtWbcmAddr, "OnLostFocus", EventArgs.Empty)
+                   Ui.Raise(n.TxtWbcmAddr, "OnLostFocus", EventArgs.Empty)
                    n.Button1.PerformClick()
                    Assert.Equal("ACHTUNG: Bitte alle Felder ausfüllen!", n.InfoBox.Text)
                    n.TxtWbcmInfos.Text = "Blick"
                    ' Each check starts anew: an address that is no JPEG/BMP undoes the good one.
                    n.TxtWbcmAddr.Text = Ui.Server & "logos/stadtblick.png"
-                   Raise(n.TxtWbcmAddr, "OnLostFocus", EventArgs.Empty)
+                   Ui.Raise(n.TxtWbcmAddr, "OnLostFocus", EventArgs.Empty)
                    Assert.Equal("Webcam-Bild muss JPEG oder BMP sein!", n.InfoBox.Text)
                    n.Button1.PerformClick()
                    Assert.Equal("ACHTUNG: Fehlerhafte Webcam-Adresse!", n.InfoBox.Text)
                    n.InfoBox.Text = ""
                    n.TxtWbcmAddr.Text = Ui.Server & "cams/fehlt.jpg"
-                   Raise(n.TxtWbcmAddr, "OnLostFocus", EventArgs.Empty)
+                   Ui.Raise(n.TxtWbcmAddr, "OnLostFocus", EventArgs.Empty)
                    Assert.Equal("ACHTUNG: Fehlerhafte Webcam-Adresse!", n.InfoBox.Text)
                    n.Button1.PerformClick()
                    Assert.Equal(before, Kept("newcams.txt").Count)

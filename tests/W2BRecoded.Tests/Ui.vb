@@ -38,14 +38,11 @@ Public Module Ui
     ' fresh settings folder that holds the given config.ini and series.w2b.
     Public Function NewMain(Optional ByVal config As String = Nothing, Optional ByVal series As String = Nothing) As Main
         With W2BRecoded.My.MyProject.Forms
-            ' Mono doesn't dispose a form's tray icon with the form; a left one crashes the run's end.
-            If .m_Main IsNot Nothing Then .m_Main.TaskIcon.Dispose()
             .CamInfoForm = Nothing
             .CamSearch = Nothing
             .LiveWebcam = Nothing
             .NewCam = Nothing
             .CamProb = Nothing
-            .Main = Nothing
         End With
         Vars.CamInfoShown = False
         Vars.CamSearchShown = False
@@ -63,11 +60,26 @@ Public Module Ui
         Vars.UseBetrCode = False
         Vars.UseHtmlUpdateMsg = False
         Vars.ChosenCamBefore = Nothing
+        Return ShowMain()
+    End Function
+
+    ' Main started again on the current settings folder, as the next program start would.
+    Public Function ShowMain() As Main
+        With W2BRecoded.My.MyProject.Forms
+            ' Mono doesn't dispose a form's tray icon with the form; a left one crashes the run's end.
+            If .m_Main IsNot Nothing Then .m_Main.TaskIcon.Dispose()
+            .Main = Nothing
+        End With
         Dim m = W2BRecoded.My.MyProject.Forms.Main
         m.Show()
         Assert.True(WaitFor(Function() m.Text.StartsWith("W2B - Webcam to Background")), "Main_Shown did not finish: " & String.Join(" | ", Shown))
         Return m
     End Function
+
+    ' Raises a control's or timer's event the way Windows Forms does, through its protected On... method.
+    Public Sub Raise(ByVal target As Object, ByVal method As String, ByVal e As EventArgs)
+        target.GetType.GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {e.GetType}, Nothing).Invoke(target, {e})
+    End Sub
 
     ' The server stand-in that tests/run.sh started, and its settings file (read at each request).
     Public ReadOnly Server As String = Environment.GetEnvironmentVariable("W2B_SERVER")
