@@ -41,10 +41,10 @@ Public Class CamInfoForm
             End If
 
 
-            ' This placeholder title means no real webcam data, so the homepage link is hidden.
-            If WebCamStrings(0) = "Kein Titel gefunden" Then
-                WebCamHP.Visible = False
-            End If
+            ' This placeholder title means no real webcam data, so the homepage and problem links
+            ' are hidden; they show again for the next webcam loaded into this window.
+            WebCamHP.Visible = WebCamStrings(0) <> "Kein Titel gefunden"
+            WbCmProb.Visible = WebCamHP.Visible
 
 
         Catch ex As System.Exception

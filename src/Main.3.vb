@@ -371,14 +371,6 @@ Partial Public Class Main
 
             ReDim VglWbCmReige(0)
 
-            ' CheckMinIntervall gets True only when the same URL is started again as last time.
-            If Turl.Text = ChosenCamBefore Then
-                CheckMinIntervall(True)
-            Else
-                CheckMinIntervall(False)
-            End If
-            ChosenCamBefore = Turl.Text
-
             'http:// prüfen
             Dim HttpCount As Byte = 0
 
@@ -393,6 +385,14 @@ Partial Public Class Main
             If HttpCount > 1 Then
                 Turl.Text = "http://" & Turl.Text
             End If
+
+            ' CheckMinIntervall gets True only when the same URL is started again as last time.
+            If Turl.Text = ChosenCamBefore Then
+                CheckMinIntervall(True)
+            Else
+                CheckMinIntervall(False)
+            End If
+            ChosenCamBefore = Turl.Text
         End If
 
         ' Settings are checked before the GUI is disabled and the worker starts.

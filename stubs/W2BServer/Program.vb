@@ -205,9 +205,15 @@ Module Program
                 SendText(Res, If(Field(F, "p") = "w2b", "OK " & S("version"), "ERR"))
             Case "/gson/newcam"
                 Dim Keys() As String = {"uname", "uemail", "wbcmname", "wbcmaddr", "wbcmhp", "wbcminfo"}
-                ' The info text may hold "&" itself, so it is everything after "&wbcminfo=".
-                Dim InfoAt As Integer = Body.IndexOf("&wbcminfo=")
-                If InfoAt >= 0 Then F("wbcminfo") = Body.Substring(InfoAt + 10)
+                ' The fields come unencoded in this order and may hold "&" themselves, so each one
+                ' runs from its "&key=" to the next field's "&key=".
+                Dim Rest As String = "&" & Body
+                For I As Integer = Keys.Length - 1 To 0 Step -1
+                    Dim At As Integer = Rest.LastIndexOf("&" & Keys(I) & "=")
+                    If At < 0 Then Continue For
+                    F(Keys(I)) = Rest.Substring(At + Keys(I).Length + 2)
+                    Rest = Rest.Substring(0, At)
+                Next
                 If Array.Exists(Keys, Function(K) String.IsNullOrEmpty(Field(F, K))) Then
                     SendText(Res, "ERR")
                 Else

@@ -166,12 +166,11 @@ Public Class CollectionTests
                    Assert.Same(m.Preview.Image, f.PreviewInfoBox.Image)
                    Assert.False(f.WebCamHP.Visible)
                    Assert.False(f.WbCmProb.Visible)
-                   f.Close()
+                   ' The open window is loaded again, with its links.
                    m.Turl.Text = Wien
                    m.WbcmDetailsBtn.PerformClick()
-                   f = Forms.CamInfoForm
-                   Assert.True(Ui.WaitFor(Function() Vars.CamInfoShown))
-                   Assert.Equal("Österreich, Wien, Stephansplatz", f.PreViewTitle.Text)
+                   Assert.Same(f, Forms.CamInfoForm)
+                   Assert.True(Ui.WaitFor(Function() f.PreViewTitle.Text = "Österreich, Wien, Stephansplatz"))
                    Assert.Equal("60", f.MinIntDisp.Text)
                    Assert.Equal(160, m.Preview.Image.Width)
                    Assert.True(f.WebCamHP.Visible)

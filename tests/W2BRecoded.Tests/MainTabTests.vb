@@ -185,6 +185,10 @@ Public Class MainTabTests
                    Assert.Equal("5", m.Tsek.Text)
                    Assert.Equal(5000, m.AktTimer.Interval)
                    m.Bstop.PerformClick()
+                   ' An address typed without "http://" is completed before the server is asked.
+                   StartCam(m, Cam.Substring(7) & "zuerich.jpg?groesse=gross&stil=tag", "6")
+                   Assert.Equal("10", m.Tsek.Text)
+                   m.Bstop.PerformClick()
                End Sub)
     End Sub
 
