@@ -239,7 +239,7 @@ Partial Public Class Main
             Dim AsReg As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
             ' StartingUP is True from here until the end of Main_Shown, while Autostart is being
             ' set from the registry rather than by the user.
-            If AsReg.GetValue("w2b") <> Nothing Then
+            If AsReg.GetValue("W2B") <> Nothing Then
                 StartingUP = True
                 Autostart.Checked = True
             End If

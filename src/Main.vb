@@ -215,10 +215,10 @@ Partial Public Class Main
 
             'Version 3.3.1.1 Erweiterung, Prüfung ob der Programmordner im Application Data noch exisitiert, dieser wird nicht mehr benötigt!
             If IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\W2B") Then
-                ' Registry value names are case-insensitive, so the "w2b" read here and the "W2B"
-                ' written below are the same entry. An empty value counts as absent. A missing Run
-                ' key or any registry error ends in the Catch below.
-                If My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True).GetValue("w2b") <> Nothing Then
+                ' The "W2B" value read here is the one rewritten below (Mono's registry matches value
+                ' names case-sensitively). An empty value counts as absent. A missing Run key or any
+                ' registry error ends in the Catch below.
+                If My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True).GetValue("W2B") <> Nothing Then
                     'Dieser Ordner wird nicht mehr benötigt, die Exe wird per Default unter AppData gespeichert, 2. Aktualisieren des Eintrages im Windows Start (USERS)
                     Dim StartPfad As String = Vars.AppDataPath & "\w2b.exe /hide"
                     ' The Run entry is only rewritten when one already existed, so this never

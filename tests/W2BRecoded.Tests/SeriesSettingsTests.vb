@@ -347,6 +347,15 @@ Public Class SeriesSettingsTests
                    Assert.True(File.Exists(Path.Combine(Vars.AppDataPath, "config.ini")))
                    Assert.False(File.Exists(DesktopLink))
                    Assert.Equal("W2B: Soll auf dem Desktop eine Verknüpfung angelegt werden?", Ui.Shown.Last)
+                   ' The next start finds the Run value; one that finds the old program folder also
+                   ' rewrites the value and removes the folder.
+                   Dim old = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "W2B")
+                   Directory.CreateDirectory(old)
+                   Microsoft.Win32.Registry.CurrentUser.OpenSubKey(RunKey, True).SetValue("W2B", "alt")
+                   m = Ui.ShowMain()
+                   Assert.True(m.Autostart.Checked)
+                   Assert.Equal(Vars.AppDataPath & "\w2b.exe /hide", RunValue)
+                   Assert.False(Directory.Exists(old))
                    m.Autostart.Checked = False
                    Assert.Null(RunValue)
                End Sub)
