@@ -70,7 +70,7 @@ Public Class CamInfoForm
         ' Only absolute http or https addresses are opened; anything else is silently ignored, so
         ' Process.Start never gets a local path or another scheme.
         If Uri.TryCreate(address, UriKind.Absolute, target) AndAlso (target.Scheme = Uri.UriSchemeHttp OrElse target.Scheme = Uri.UriSchemeHttps) Then
-            System.Diagnostics.Process.Start(target.AbsoluteUri)
+            Process.Start(target.AbsoluteUri)
         End If
     End Sub
 

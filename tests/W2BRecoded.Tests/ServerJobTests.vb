@@ -198,6 +198,38 @@ Public Class ServerJobTests
     End Sub
 
     <Fact>
+    Public Sub WebLinksGoToTheDesktopOpener()
+        ' A logging xdg-open first in PATH stands for the desktop's opener.
+        Dim bin = Path.Combine(Path.GetTempPath, "w2b-opener-" & Guid.NewGuid.ToString("N"))
+        Dim opened = Path.Combine(bin, "opened.txt")
+        Directory.CreateDirectory(bin)
+        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> " & opened & vbLf)
+        System.Diagnostics.Process.Start("chmod", "+x " & Path.Combine(bin, "xdg-open")).WaitForExit()
+        Dim oldPath = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", bin & ":" & oldPath)
+        Try
+            Ui.Run(Sub()
+                       Dim m = Ui.NewMain()
+                       ClickLink(m.LinkLabel1)
+                       ClickLink(m.LinkLabel2)
+                       Ui.Raise(m.PictureBox1, "OnClick", EventArgs.Empty)
+                       Ui.Raise(m.PictureBox2, "OnClick", EventArgs.Empty)
+                       m.Turl.Text = Ui.Server & "cams/alex.jpg"
+                       m.WbcmDetailsBtn.PerformClick()
+                       Dim f = W2BRecoded.My.MyProject.Forms.CamInfoForm
+                       Assert.True(Ui.WaitFor(Function() Vars.CamInfoShown))
+                       ClickLink(f.WebCamHP)
+                       Ui.Raise(f.BetrLogo, "OnClick", EventArgs.Empty)
+                       Assert.True(Ui.WaitFor(Function() File.Exists(opened) AndAlso File.ReadAllLines(opened).Length = 6))
+                       Assert.False(m.IsDisposed)
+                   End Sub)
+            Assert.Equal({Ui.Server, Ui.Server, Ui.Server & "betreiber/stadtblick.html", Ui.Server & "feedback.html", Ui.Server & "homepage/alex.html", Ui.Server & "spenden.html"}, File.ReadAllLines(opened).OrderBy(Function(l) l))
+        Finally
+            Environment.SetEnvironmentVariable("PATH", oldPath)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SuggestedWebcamIsCheckedAndKept()
         Ui.Run(Sub()
                    Dim m = Ui.NewMain()
