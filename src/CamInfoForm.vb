@@ -89,9 +89,6 @@ Public Class CamInfoForm
     End Sub
 
     Private Sub CamInfoForm_Shown(sender As Object, e As EventArgs) Handles Me.Shown
-        If WebCamStrings(0) = "Kein Titel gefunden" Then
-            WbCmProb.Visible = False
-        End If
         ' Stays True only while this form is open; FormClosed resets it.
         CamInfoShown = True
     End Sub
