@@ -30,6 +30,7 @@ Public Class LiveWebcam
 	''' camera reports once per interval.
 	''' </summary>
 	Private Sub GetImage()
+		Dim hwresponse As HttpWebResponse = Nothing
 		Try
 
 			Dim stream As Object
@@ -61,12 +62,14 @@ Public Class LiveWebcam
 			hwrequest.Method = "GET"
             hwrequest.UserAgent = "W2B-Live"
 
-			Dim hwresponse As HttpWebResponse : hwresponse = hwrequest.GetResponse
+			hwresponse = hwrequest.GetResponse
 			stream = New StreamReader(hwresponse.GetResponseStream)
 			Me.BackgroundImage = Image.FromStream(stream.BaseStream)
 			hwresponse.Close()
 			stream.Close()
 		Catch ex As Exception
+			' An answer that is no image still holds its connection until it is closed.
+			If hwresponse IsNot Nothing Then hwresponse.Close()
 			MsgBox(ex.Message + vbNewLine + vbNewLine + "Fehlercode 12", MsgBoxStyle.Critical, Vars.PrgName)
 			If Vars.IsBeta Then
 				MsgBox(ex.ToString, MsgBoxStyle.Information, "W2B - Fehlercode 12 - DEGUB")

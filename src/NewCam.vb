@@ -9,6 +9,7 @@ Public Class NewCam
     Dim WbcmUriOK As Boolean = False
 
     Private Sub TxtWbcmAddr_LostFocus(sender As Object, e As EventArgs) Handles TxtWbcmAddr.LostFocus
+        Dim Resp As HttpWebResponse = Nothing
         Try
             WbcmUriOK = False
             ' The match is case-sensitive and may sit anywhere in the text, so ".JPG" fails while
@@ -46,7 +47,7 @@ Public Class NewCam
                 Req.Proxy = WebProxy
             End If
             Req.Method = "GET"
-            Dim Resp As HttpWebResponse = Req.GetResponse
+            Resp = Req.GetResponse
             Dim Sr As Object = New System.IO.StreamReader(Resp.GetResponseStream)
             ' A failed request or data that is not an image throws, and the Catch leaves the flag
             ' False.
@@ -55,6 +56,7 @@ Public Class NewCam
             Sr.Close()
             WbcmUriOK = True
         Catch ex As Exception
+            If Resp IsNot Nothing Then Resp.Close()
             InfoBox.Text = "ACHTUNG: Fehlerhafte Webcam-Adresse!"
             WbcmUriOK = False
         End Try

@@ -236,6 +236,20 @@ Public Class CollectionTests
                    Assert.Equal(640, l.BackgroundImage.Width)
                    Assert.Equal(60000, l.AktTimer.Interval)
                    Assert.Empty(Ui.Shown)
+                   l.Close()
+                   ' A camera that answers with a page: every fetch fails alike and gives its
+                   ' connection back, so the third one is not left waiting for one.
+                   m.Tabs.SelectedTab = m.HauptTab
+                   m.Turl.Text = Ui.Server & "homepage/alex.html"
+                   m.WbcmDetailsBtn.PerformClick()
+                   Ui.Raise(f.LiveView, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.LiveView.Links(0)))
+                   l = Forms.LiveWebcam
+                   Ui.Raise(l.AktTimer, "OnTick", EventArgs.Empty)
+                   Ui.Raise(l.AktTimer, "OnTick", EventArgs.Empty)
+                   Dim failures = Ui.Shown.Where(Function(s) s.EndsWith("Fehlercode 12")).ToList
+                   Assert.Equal(3, failures.Count)
+                   Assert.Single(failures.Distinct)
+                   l.Close()
                End Sub)
     End Sub
 
