@@ -518,7 +518,8 @@ Partial Public Class Main
 
         For Each AvEnFnct In SRAWmodulesSplitNr1
             Dim AvEnFnctSplitNr2() As String = AvEnFnct.Split("=")
-            EnFnctList.Add(AvEnFnctSplitNr2(CInt("0")), AvEnFnctSplitNr2(CInt("1")))
+            ' An entry without "=", such as the empty one after a closing ";", names no feature.
+            If AvEnFnctSplitNr2.Length > 1 Then EnFnctList.Add(AvEnFnctSplitNr2(CInt("0")), AvEnFnctSplitNr2(CInt("1")))
         Next
 
         For Each AvEnFncts In EnFnctList

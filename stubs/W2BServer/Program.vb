@@ -185,7 +185,7 @@ Module Program
                         SendText(Res, Msg)
                     Case "fts"
                         SendText(Res, "opcode=" & Flag(S, "opcode").ToString.ToLower & ";man_next_wbcm=" & Flag(S, "man_next_wbcm").ToString.ToLower &
-                                 ";update_msg_is_html=" & Flag(S, "update_msg_is_html").ToString.ToLower)
+                                 ";update_msg_is_html=" & Flag(S, "update_msg_is_html").ToString.ToLower & ";")
                     Case Else
                         ' "true" only when the server's version is newer than the client's.
                         Dim Client As Version = Nothing, Server As Version = Nothing
