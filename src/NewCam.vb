@@ -83,7 +83,7 @@ Public Class NewCam
 
         Try
             ' Only a reply beginning with "OK" counts as success.
-            If CStr(NetWeb.HTTPStringPost(Vars.GSON_Weblinks(9), "uname=" & TxtName.Text & "&uemail=" & TxtEmail.Text & "&wbcmname=" & TxtWbcmName.Text & "&wbcmaddr=" & TxtWbcmAddr.Text & "&wbcmhp=" & TxtWbcmHp.Text & "&wbcminfo=" & TxtWbcmInfos.Text, Vars.ProxyUsername, Vars.ProxyPassword, Vars.ProxyAdresse, Vars.ProxyAnonym, Vars.UseSystemProxy, True)).StartsWith("OK") Then
+            If CStr(NetWeb.HTTPStringPost(Vars.GSON_Weblinks(9), "uname=" & Uri.EscapeDataString(TxtName.Text) & "&uemail=" & Uri.EscapeDataString(TxtEmail.Text) & "&wbcmname=" & Uri.EscapeDataString(TxtWbcmName.Text) & "&wbcmaddr=" & Uri.EscapeDataString(TxtWbcmAddr.Text) & "&wbcmhp=" & Uri.EscapeDataString(TxtWbcmHp.Text) & "&wbcminfo=" & Uri.EscapeDataString(TxtWbcmInfos.Text), Vars.ProxyUsername, Vars.ProxyPassword, Vars.ProxyAdresse, Vars.ProxyAnonym, Vars.UseSystemProxy, True)).StartsWith("OK") Then
                 InfoBox.Text = "Abgeschickt!"
                 MsgBox("Vielen Dank für deinen Vorschlag!" & vbNewLine & "Die Webcam wird geprüft und anschließend ggf. hinzugefügt. Dieser Vorgang kann allerding eine Zeit dauern." & vbNewLine & vbNewLine & "Dir wurde eine E-Mail zugeschickt, in der alles nochmal zusammengefasst wird.", vbInformation + vbOKOnly, "W2B - Vielen Dank")
                 ' Name and e-mail are kept for a further suggestion. The flag stays True, but the

@@ -205,28 +205,17 @@ Module Program
                 SendText(Res, If(Field(F, "p") = "w2b", "OK " & S("version"), "ERR"))
             Case "/gson/newcam"
                 Dim Keys() As String = {"uname", "uemail", "wbcmname", "wbcmaddr", "wbcmhp", "wbcminfo"}
-                ' The fields come unencoded in this order and may hold "&" themselves, so each one
-                ' runs from its "&key=" to the next field's "&key=".
-                Dim Rest As String = "&" & Body
-                For I As Integer = Keys.Length - 1 To 0 Step -1
-                    Dim At As Integer = Rest.LastIndexOf("&" & Keys(I) & "=")
-                    If At < 0 Then Continue For
-                    F(Keys(I)) = Rest.Substring(At + Keys(I).Length + 2)
-                    Rest = Rest.Substring(0, At)
-                Next
                 If Array.Exists(Keys, Function(K) String.IsNullOrEmpty(Field(F, K))) Then
                     SendText(Res, "ERR")
                 Else
-                    AppendLine("newcams.txt", String.Join("|", Array.ConvertAll(Keys, Function(K) OneLine(F(K)))))
+                    AppendLine("newcams.txt", String.Join("|", Array.ConvertAll(Keys, Function(K) OneLine(WebUtility.UrlDecode(F(K))))))
                     SendText(Res, "OK")
                 End If
             Case "/gson/report"
-                ' The error text may hold "&" and newlines: everything after the first "&e=".
-                Dim At As Integer = Body.IndexOf("&e=")
-                If At < 0 OrElse Field(F, "n") Is Nothing Then
+                If Field(F, "n") Is Nothing OrElse Field(F, "e") Is Nothing Then
                     SendText(Res, "ERR")
                 Else
-                    AppendLine("reports.txt", OneLine(F("n")) & "|" & OneLine(Body.Substring(At + 3)))
+                    AppendLine("reports.txt", OneLine(WebUtility.UrlDecode(F("n"))) & "|" & OneLine(WebUtility.UrlDecode(F("e"))))
                     SendText(Res, "OK")
                 End If
             Case "/" & UpdatePath

@@ -239,13 +239,13 @@ Public Class ServerJobTests
                    n.TxtEmail.Text = "max@example.org"
                    n.TxtWbcmName.Text = "Extra"
                    n.TxtWbcmHp.Text = "http://example.org/extra"
-                   n.TxtWbcmInfos.Text = "Blick & Wetter"
+                   n.TxtWbcmInfos.Text = "Blick & Wetter, Sicht 10+ km"
                    n.TxtWbcmAddr.Text = Ui.Server.Substring(7) & "cams/extra.jpg?stil=tag&x=1"
                    Ui.Raise(n.TxtWbcmAddr, "OnLostFocus", EventArgs.Empty)
                    Assert.Equal(Ui.Server & "cams/extra.jpg?stil=tag&x=1", n.TxtWbcmAddr.Text)
                    Assert.NotNull(n.PreviewBox.Image)
                    n.Button1.PerformClick()
-                   Assert.Equal("Max|max@example.org|Extra|" & Ui.Server & "cams/extra.jpg?stil=tag&x=1|http://example.org/extra|Blick & Wetter", Kept("newcams.txt").Last)
+                   Assert.Equal("Max|max@example.org|Extra|" & Ui.Server & "cams/extra.jpg?stil=tag&x=1|http://example.org/extra|Blick & Wetter, Sicht 10+ km", Kept("newcams.txt").Last)
                    Assert.Equal("Abgeschickt!", n.InfoBox.Text)
                    Assert.StartsWith("W2B - Vielen Dank: Vielen Dank für deinen Vorschlag!", Ui.Shown.Single)
                    Assert.Equal({"Max", "max@example.org", "", "", "", ""}, {n.TxtName.Text, n.TxtEmail.Text, n.TxtWbcmName.Text, n.TxtWbcmAddr.Text, n.TxtWbcmHp.Text, n.TxtWbcmInfos.Text})
