@@ -26,7 +26,7 @@ Public Class CamInfoForm
                     Throw New System.Exception("Webcambild kann nicht heruntergeladen werden!")
                 End If
                 Dim stream As New IO.MemoryStream(picstream)
-                BetrLogo.Image = Image.FromStream(stream)
+                BetrLogo.Image = New Bitmap(Image.FromStream(stream))
                 stream.Dispose()
 
                 BetrLogo.Visible = True

@@ -117,7 +117,7 @@ Public Class CamSearch
                 ' fields from it later.
                 WebCamStrings = CStr(NetWeb.HTTPStringGet(GSON_Weblinks(2), "v=" & AppVersInfo & "&id=" & CamNum, ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)).Split(";")
                 Dim stream As Stream = New MemoryStream(NetWeb.HTTPGetFileStream(Main.GetThumbUrl(WebCamStrings(2), WebCamStrings(7)), Nothing, AuthCheck, AuthUsername, AuthPassword, ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, False, True))
-                Preview.Image = Image.FromStream(stream)
+                Preview.Image = New Bitmap(Image.FromStream(stream))
                 ' Main receives the same Image object as this preview.
                 Main.Preview.Image = Preview.Image
                 Main.Cams.SelectedItem = Cams.SelectedItem

@@ -316,7 +316,7 @@ Partial Public Class Main
                 RemData = NetWeb.HTTPGetFileStream(GetThumbUrl(WebCamStrings(2), WebCamStrings(7)), Nothing, AuthCheck, AuthUsername, AuthPassword, ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, False, True)
                 If RemData Is Nothing Then Throw New Exception("Webcambild kann nicht heruntergeladen werden!")
                 ThumbData = New MemoryStream(RemData)
-                Preview.Image = Image.FromStream(ThumbData)
+                Preview.Image = New Bitmap(Image.FromStream(ThumbData))
                 ThumbData.Close()
                 If CamInfoShown Then CamInfoForm.LoadCamInfo()
                 ClearStatusText()
@@ -489,7 +489,7 @@ Partial Public Class Main
                 End If
                 If RemData Is Nothing Then Throw New Exception("Webcambild kann nicht heruntergeladen werden!")
                 ThumbData = New MemoryStream(RemData)
-                Preview.Image = Image.FromStream(ThumbData)
+                Preview.Image = New Bitmap(Image.FromStream(ThumbData))
                 ThumbData.Close()
                 If CamInfoShown Then
                     CamInfoForm.LoadCamInfo()

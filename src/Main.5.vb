@@ -77,7 +77,7 @@ Partial Public Class Main
 
             Dim MemStream As Stream = New MemoryStream(ImgData)
 
-            Preview.Image = Image.FromStream(MemStream)
+            Preview.Image = New Bitmap(Image.FromStream(MemStream))
             MemStream.Close()
 
             ' The first call opens the info window. Later calls only reload its data into the
