@@ -14,12 +14,13 @@ Public Class AddIn
     ''' </summary>
     Public Shared Function ComputeHashofFile(ByVal FilePath As String, ByVal HashMode As Byte) As String
 
+        Dim fs As FileStream = Nothing
         Try
             Dim bHash() As Byte
             Dim HashString As String = ""
             Dim Hash As String = ""
 
-            Dim fs As New FileStream(FilePath, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
+            fs = New FileStream(FilePath, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
 
             Dim HashModus As Byte = HashMode
             Select Case HashModus
@@ -39,6 +40,7 @@ Public Class AddIn
                     Dim makehash As New SHA512Managed
                     bHash = makehash.ComputeHash(fs)
                 Case Else
+                    fs.Close()
                     MsgBox("Kein Hashmode angegeben!", MsgBoxStyle.Critical)
                     Return "-1"
             End Select
@@ -56,6 +58,7 @@ Public Class AddIn
             Return LCase(HashString)
 
         Catch ex As Exception
+            If fs IsNot Nothing Then fs.Close()
             MsgBox("Bei der Generierung der MD5-Checksum ist ein Fehler aufegtreten:" & vbCrLf & vbCrLf & ex.ToString, MsgBoxStyle.Critical)
             Return "-1"
         End Try
@@ -110,7 +113,8 @@ Public Class AddIn
 
     Public Shared Function ChooseColortoHex() As String
         Dim CD As New ColorDialog
-        CD.ShowDialog()
+        ' A cancelled dialog gives Nothing, so the caller can tell it from a chosen colour.
+        If CD.ShowDialog() <> DialogResult.OK Then Return Nothing
 
         ' Each channel is padded to two digits, so R=255, G=8, B=0 gives "#FF0800".
         Dim bHex As String = Hex(CD.Color.B)

@@ -5,6 +5,7 @@ Public Class CamInfoForm
         If Not NetworkAv Then
             MsgBox("Nicht möglich! Keine Netzwerkverbindung! Bitte überprüfen.", MsgBoxStyle.Critical)
             Me.Close()
+            Exit Sub
         End If
         PreviewInfoBox.Image = Main.Preview.Image
         PreviewInfoTxt.Text = WebCamStrings(1)

@@ -243,6 +243,7 @@ Partial Public Class Main
                 StartingUP = True
                 Autostart.Checked = True
             End If
+            AsReg.Close()
 
             'Starteinstellungen
             For i = 0 To c.Length - 1

@@ -81,11 +81,17 @@ Partial Public Class Main
                     Dim RegStr = AppDataPath + "\w2b.exe /hide"
                     ' OpenSubKey returns Nothing if the key is missing. The resulting exception
                     ' ends in the outer Catch with Fehlercode 7.
-                    My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True).SetValue("W2B", RegStr)
+                    With My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
+                        .SetValue("W2B", RegStr)
+                        .Close()
+                    End With
                     SaveConfig()
                 Else
                     Try
-                        My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True).DeleteValue("W2B")
+                        With My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
+                            .DeleteValue("W2B")
+                            .Close()
+                        End With
                     Catch ex As Exception
                         WriteLog(ex.ToString)
                     End Try
@@ -239,7 +245,7 @@ Partial Public Class Main
             If e.Result = "Err" Then
                 EnableGUI()
                 Me.Show()
-            ElseIf Not e.Result = "SilentErr" Then
+            ElseIf e.Result IsNot Nothing AndAlso Not e.Result = "SilentErr" Then
                 Dim TIText = "Aktuelle Webcam: " & fName
                 ' NotifyIcon.Text accepts at most 63 characters and throws if given more. 59
                 ' characters plus "..." makes 62.

@@ -218,16 +218,18 @@ Partial Public Class Main
                 ' The "W2B" value read here is the one rewritten below (Mono's registry matches value
                 ' names case-sensitively). An empty value counts as absent. A missing Run key or any
                 ' registry error ends in the Catch below.
-                If My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True).GetValue("W2B") <> Nothing Then
+                Dim RunKey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
+                If RunKey.GetValue("W2B") <> Nothing Then
                     'Dieser Ordner wird nicht mehr benötigt, die Exe wird per Default unter AppData gespeichert, 2. Aktualisieren des Eintrages im Windows Start (USERS)
                     Dim StartPfad As String = Vars.AppDataPath & "\w2b.exe /hide"
                     ' The Run entry is only rewritten when one already existed, so this never
                     ' switches autostart on by itself.
-                    My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True).SetValue("W2B", StartPfad)
+                    RunKey.SetValue("W2B", StartPfad)
 
                     'Kopieren und Einträge ersetzen
                     IO.File.Copy(Application.ExecutablePath, Vars.AppDataPath & "\w2b.exe", True)
                 End If
+                RunKey.Close()
 
                 ' The old folder is deleted with all its contents whether or not a Run entry was
                 ' found.

@@ -21,6 +21,7 @@ Public Class WindowsMods
 		End Try
 	End Function
 	Public Shared Function CreateShortcut(sLinkFile As String, sTargetFile As String, Optional sArguments As String = "", Optional sDescription As String = "", Optional sWorkingDir As String = "") As Boolean
+		Dim Placed As Boolean = False
 		Try
 			Dim wsh As New Shell32.Shell
 			' sLinkFile must contain a backslash. "C:\Links\App.lnk" gives folder "C:\Links" and
@@ -33,6 +34,7 @@ Public Class WindowsMods
 			' to turn into a link.
 			FileOpen(sDesktop, sLinkFile, OpenMode.Output)
 			FileClose(sDesktop)
+			Placed = True
 			Dim Link As Shell32.ShellLinkObject
 			Link = wsh.NameSpace(sFolder).Items.Item(sName).GetLink
 			' set the shortcut arguments, if any
@@ -52,7 +54,7 @@ Public Class WindowsMods
 			Return True
 		Catch ex As Exception
 			' Removes the placeholder so a failed run does not leave an empty file behind.
-			If IO.File.Exists(sLinkFile) Then Kill(sLinkFile)
+			If Placed AndAlso IO.File.Exists(sLinkFile) Then Kill(sLinkFile)
 			Return False
 		End Try
 	End Function
