@@ -9,8 +9,6 @@ Imports System.Drawing
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
-    'Wird vom Windows Form-Designer benötigt.
-
     Private Sub WbcmDetailsBtn_Click(sender As Object, e As EventArgs) Handles WbcmDetailsBtn.Click
         Try
             If Not ServerAv Then

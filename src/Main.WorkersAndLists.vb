@@ -6,12 +6,6 @@ Imports System.Threading
 Partial Public Class Main
     Inherits Form
 
-    'Simple
-
-    'Tooklit
-
-    'Toolkit Designer
-
 #Region "Settings"
     Private Sub Autostart_CheckedChanged(sender As Object, e As EventArgs) Handles Autostart.CheckedChanged
         ' StartingUP blocks registry writes while the settings are being loaded into the controls.
@@ -372,7 +366,6 @@ Partial Public Class Main
         Process.Start(GSON_Weblinks(0))
     End Sub
 
-    'Rest
     Private Sub StatTxtTimer_Tick(sender As Object, e As EventArgs) Handles StatTxtTimer.Tick
         StatusText.Text = ""
         StatTxtTimer.Enabled = False
