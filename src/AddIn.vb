@@ -22,8 +22,7 @@ Public Class AddIn
 
             fs = New FileStream(FilePath, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
 
-            Dim HashModus As Byte = HashMode
-            Select Case HashModus
+            Select Case HashMode
                 Case 0
                     Dim makehash As New MD5CryptoServiceProvider
                     bHash = makehash.ComputeHash(fs)
@@ -73,8 +72,7 @@ Public Class AddIn
             Dim HashString As String = ""
             Dim Hash As String = ""
 
-            Dim HashModus As Byte = HashMode
-            Select Case HashModus
+            Select Case HashMode
                 Case 0
                     Dim makehash As New MD5CryptoServiceProvider
                     ' ASCII encoding turns every non-ASCII character into "?", so different texts

@@ -46,7 +46,6 @@ Public Class CamSearch
         Dim arr(count) As String
         Dim haupt(count) As String
         Dim akt(count) As String
-        Dim suf(count) As String
         Dim cl As String = Cland.SelectedItem
         cl = cl.ToLower
         Dim cc As String = Ccountry.SelectedItem

@@ -15,7 +15,7 @@ Public Class LiveWebcam
 	Private Sub LiveWebcam_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 		' Zero falls back to one minute; otherwise seconds become milliseconds, e.g. 15 gives
 		' 15000. A negative value makes the Interval setter throw.
-		If (Intervall = 0 Or Intervall = 0) Then
+		If Intervall = 0 Then
 			AktTimer.Interval = 60000
 		Else
 			AktTimer.Interval = Intervall * 1000
@@ -33,7 +33,6 @@ Public Class LiveWebcam
 		Dim hwresponse As HttpWebResponse = Nothing
 		Try
 
-			Dim stream As Object
 			Dim hwrequest As HttpWebRequest
             Dim hwproxy As New WebProxy
             Dim networkCred As New NetworkCredential
@@ -63,10 +62,8 @@ Public Class LiveWebcam
             hwrequest.UserAgent = "W2B-Live"
 
 			hwresponse = hwrequest.GetResponse
-			stream = New StreamReader(hwresponse.GetResponseStream)
-			Me.BackgroundImage = Image.FromStream(stream.BaseStream)
+			Me.BackgroundImage = Image.FromStream(hwresponse.GetResponseStream)
 			hwresponse.Close()
-			stream.Close()
 		Catch ex As Exception
 			' An answer that is no image still holds its connection until it is closed.
 			If hwresponse IsNot Nothing Then hwresponse.Close()

@@ -197,8 +197,7 @@ Partial Public Class Main
             TaskIcon.BalloonTipTitle = "W2B-Benachrichtigung"
             TaskIcon.BalloonTipText = """Nächste Webcam"" funktioniert nur zusammen mit aktivierter Reihe!"
             TaskIcon.BalloonTipIcon = ToolTipIcon.Info
-            ' The string "10000" is converted to the Integer timeout, 10000 ms.
-            TaskIcon.ShowBalloonTip("10000")
+            TaskIcon.ShowBalloonTip(10000)
         End If
     End Sub
 

@@ -380,7 +380,7 @@ Partial Public Class Main
             End If
 
             If Not Turl.Text.Contains("https") Then
-                HttpCount = CType(HttpCount + 1, Byte)
+                HttpCount += 1
             End If
 
             If HttpCount > 1 Then

@@ -156,9 +156,9 @@ Partial Public Class Main
     '###     Version 1.1.0  ###
     '##########################
     Private Sub GetList()
-        Dim CamlistRaw As String = NetWeb.HTTPStringGet(GSON_Weblinks(CInt("2")), "v=" & AppVersInfo, ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)
+        Dim CamlistRaw As String = NetWeb.HTTPStringGet(GSON_Weblinks(2), "v=" & AppVersInfo, ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)
         Dim CamlistString() As String = CamlistRaw.Split(";"c)
-        ReDim WebCamId(CInt(CamlistString.Length - 2))
+        ReDim WebCamId(CamlistString.Length - 2)
         Dim CamlistSingleItem() As String
         Cams.Items.Clear()
         For I As Integer = 0 To CamlistString.Length - 2
@@ -182,7 +182,7 @@ Partial Public Class Main
         If UseBetrCode = True Then
             DBPostRequest = DBPostRequest & "&hash=" & BetrCode
         End If
-        Return NetWeb.HTTPStringPost(GSON_Weblinks(CInt("2")), DBPostRequest, ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)
+        Return NetWeb.HTTPStringPost(GSON_Weblinks(2), DBPostRequest, ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)
     End Function
 
     '##########################################################
@@ -288,7 +288,7 @@ Partial Public Class Main
             '### Check ###
             If UpdateAv = True Then
 
-                Dim UpdateRawInfoMsg As String = NetWeb.HTTPStringGet(GSON_Weblinks(CInt("3")), "a=" & IntAppName & "&v=msg", ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)
+                Dim UpdateRawInfoMsg As String = NetWeb.HTTPStringGet(GSON_Weblinks(3), "a=" & IntAppName & "&v=msg", ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)
                 '### WINDOW DIALOG ###
                 Dim UpdateAvAnsw As Boolean = False
                 If UseHtmlUpdateMsg = True Then
@@ -300,8 +300,8 @@ Partial Public Class Main
 
                 '### Download ###
                 If UpdateAvAnsw = True Then
-                    Dim DwlUrl As String = NetWeb.HTTPStringGet(GSON_Weblinks(CInt("4")), "a=" & IntAppName & "&v=dwl", ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, False)
-                    Dim DwlCSum As String = NetWeb.HTTPStringGet(GSON_Weblinks(CInt("4")), "a=" & IntAppName & "&v=id", ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)
+                    Dim DwlUrl As String = NetWeb.HTTPStringGet(GSON_Weblinks(4), "a=" & IntAppName & "&v=dwl", ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, False)
+                    Dim DwlCSum As String = NetWeb.HTTPStringGet(GSON_Weblinks(4), "a=" & IntAppName & "&v=id", ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)
                     '##########################################################################
                     '### Suche nach gültigem Dateipfad und Namen für den   Updatedownload   ###
                     '##########################################################################
@@ -386,7 +386,7 @@ Partial Public Class Main
             NetworkAv = True
             If ServerAvCheckState = True Or ForceServerCheck = True Then
                 Try
-                    If (NetWeb.HTTPStringGet(GSON_Weblinks(CInt("5")), "p=w2b&v=" & AppVersInfo, ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, False)).StartsWith("OK") Then
+                    If (NetWeb.HTTPStringGet(GSON_Weblinks(5), "p=w2b&v=" & AppVersInfo, ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, False)).StartsWith("OK") Then
                         If ForceServerCheck = True Then
                             Return "1"
                         Else
@@ -430,7 +430,7 @@ Partial Public Class Main
         If Cache = 0 Then
             ReturnedThumb = URL
         Else
-            ReturnedThumb = GSON_Weblinks(CInt("6")) & ImageHash & "." & DateiEnd(CInt(DateiEnd.Length - 1))
+            ReturnedThumb = GSON_Weblinks(6) & ImageHash & "." & DateiEnd(DateiEnd.Length - 1)
         End If
         Return ReturnedThumb
     End Function
@@ -492,7 +492,7 @@ Partial Public Class Main
         Dim DecrypKeyPC As String = "7616cb4b34a81faF99058f434151705a8b4RRad304b59433D86c932285FKNDLe9bfad5fa84289a493b149f9b19dfd54KK4bd62C10d969eb1cf261fVB1055df74d929f19ec531e05"
         Dim DecKey As String = GetPcUID(DecrypKeyPC)
         Try
-            SRAWmodules = NetWeb.HTTPStringGet(GSON_Weblinks(CInt("3")), "a=" & IntAppName & "&v=fts", ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)
+            SRAWmodules = NetWeb.HTTPStringGet(GSON_Weblinks(3), "a=" & IntAppName & "&v=fts", ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)
             If SRAWmodules.StartsWith("ERR/") Then Throw New Exception
             File.WriteAllText(ModuleFilePath, AddIn.EncrypString(DecKey, SRAWmodules))
         Catch ex As Exception
@@ -519,7 +519,7 @@ Partial Public Class Main
         For Each AvEnFnct In SRAWmodulesSplitNr1
             Dim AvEnFnctSplitNr2() As String = AvEnFnct.Split("=")
             ' An entry without "=", such as the empty one after a closing ";", names no feature.
-            If AvEnFnctSplitNr2.Length > 1 Then EnFnctList.Add(AvEnFnctSplitNr2(CInt("0")), AvEnFnctSplitNr2(CInt("1")))
+            If AvEnFnctSplitNr2.Length > 1 Then EnFnctList.Add(AvEnFnctSplitNr2(0), AvEnFnctSplitNr2(1))
         Next
 
         For Each AvEnFncts In EnFnctList
@@ -561,12 +561,10 @@ Partial Public Class Main
     '##################################################
     Private Sub Main_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         If RestartApp = True Then
-            Dim APth As String = AppDataPath & "\w2b.exe"
-            Dim WriteCloneProc As New Process
-            Dim WForm2Process = WriteCloneProc.StartInfo
-            WForm2Process.FileName = APth
-            WForm2Process.Arguments = StartCloneArgs
-            WriteCloneProc.Start()
+            Dim CloneProc As New Process
+            CloneProc.StartInfo.FileName = AppDataPath & "\w2b.exe"
+            CloneProc.StartInfo.Arguments = StartCloneArgs
+            CloneProc.Start()
         End If
     End Sub
     '##################################################
@@ -577,10 +575,9 @@ Partial Public Class Main
             If ExitNoSave = False Then SaveConfig()
             e.Cancel = False
             If UpdateAv = True Then
-                Dim WriteUpdProcess As New Process
-                Dim WForm2Process = WriteUpdProcess.StartInfo
-                WForm2Process.FileName = NewVersUpdatePath
-                WriteUpdProcess.Start()
+                Dim UpdProcess As New Process
+                UpdProcess.StartInfo.FileName = NewVersUpdatePath
+                UpdProcess.Start()
             End If
         End If
     End Sub

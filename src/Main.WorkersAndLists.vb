@@ -13,7 +13,7 @@ Partial Public Class Main
             Try
                 If Autostart.Checked = True Then
                     If Tsek.Text = Nothing Then
-                        Dim NoIntEx = MsgBox("Bitte einen Intervall in Sekunden eingeben!", MsgBoxStyle.Exclamation, PrgName)
+                        MsgBox("Bitte einen Intervall in Sekunden eingeben!", MsgBoxStyle.Exclamation, PrgName)
                         NoRegEdit = True
                         ' Unchecking raises CheckedChanged again and runs the Else branch, which
                         ' tries to delete the Run value. If the value does not exist, that failure
@@ -22,14 +22,14 @@ Partial Public Class Main
                         Exit Sub
                     End If
                     If Turl.Text = Nothing And Not ReiheCheckBox.Checked = True Then
-                        Dim NoUrlEx = MsgBox("Bitte eine HTTP(S)-URL eingeben!", MsgBoxStyle.Exclamation, PrgName)
+                        MsgBox("Bitte eine HTTP(S)-URL eingeben!", MsgBoxStyle.Exclamation, PrgName)
                         NoRegEdit = True
                         Autostart.Checked = False
                         Exit Sub
                     End If
                     If Cauth.Checked = True Then
                         If Tname.Text = Nothing Or Tpw.Text = Nothing Then
-                            Dim NoAuthEx = MsgBox("Bitte Benutzername und Passwort eingeben!", MsgBoxStyle.Exclamation, PrgName)
+                            MsgBox("Bitte Benutzername und Passwort eingeben!", MsgBoxStyle.Exclamation, PrgName)
                             NoRegEdit = True
                             Autostart.Checked = False
                             Exit Sub
@@ -44,7 +44,7 @@ Partial Public Class Main
                             Tsek.Text = "2"
                         End If
                     Catch ex As Exception
-                        Dim NoIntEx = MsgBox("Bitte einen Intervall in Sekunden eingeben!", MsgBoxStyle.Critical, PrgName)
+                        MsgBox("Bitte einen Intervall in Sekunden eingeben!", MsgBoxStyle.Critical, PrgName)
                         Label2.ForeColor = Color.Red
                         NoRegEdit = True
                         Autostart.Checked = False
@@ -125,7 +125,6 @@ Partial Public Class Main
                 ' worked, so the next run starts from it.
                 Dim DwlCount As Byte 'Damit nicht verschiedene Versionen einer Datei akkumuliert werden
                 Dim DeleteSuccess As Boolean
-                Dim PicBataBin As System.IO.MemoryStream = New IO.MemoryStream
                 If ReiheCheckBox.Checked Then 'Zufallsreihenfolge aktiv?
                     If WbCmReiheZufall.Checked Then
                         Dim Randomizer As New Random
@@ -201,12 +200,9 @@ Partial Public Class Main
                 ' A Nothing result is turned into an exception so that it goes through the same
                 ' error tolerance as any other failure.
                 If rBda Is Nothing Then Throw New Exception("Webcambild kann nicht heruntergeladen werden!")
-                Dim imgStream As New MemoryStream(rBda)
-                imgStream.CopyTo(PicBataBin)
                 ' The file must be complete on disk before BGchange, which receives only the path.
-                File.WriteAllBytes(PicDestPath, PicBataBin.ToArray)
+                File.WriteAllBytes(PicDestPath, rBda)
                 BGchange(PicDestPath) 'Bild als Desktophintergrund verwenden
-                imgStream.Dispose() : PicBataBin.Dispose()
 
                 ' The completed handler shows this URL in the tray tooltip.
                 e.Result = FName

@@ -185,7 +185,7 @@ Public Class NetWeb
 				Dim wc As New WebClient
 				wc.Proxy = System.Net.WebRequest.GetSystemWebProxy()
 				wc.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
-				Dim serverReply As String = wc.UploadString(Vars.GSON_Weblinks(10), "n=" & Uri.EscapeDataString(AppName) & "&e=" & Uri.EscapeDataString(RepError))
+				wc.UploadString(Vars.GSON_Weblinks(10), "n=" & Uri.EscapeDataString(AppName) & "&e=" & Uri.EscapeDataString(RepError))
 			End If
 			Return "1"
 		Catch ex As Exception

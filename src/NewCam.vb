@@ -48,12 +48,10 @@ Public Class NewCam
             End If
             Req.Method = "GET"
             Resp = Req.GetResponse
-            Dim Sr As Object = New System.IO.StreamReader(Resp.GetResponseStream)
             ' A failed request or data that is not an image throws, and the Catch leaves the flag
             ' False.
-            PreviewBox.Image = Bitmap.FromStream(Sr.BaseStream)
+            PreviewBox.Image = Bitmap.FromStream(Resp.GetResponseStream)
             Resp.Close()
-            Sr.Close()
             WbcmUriOK = True
         Catch ex As Exception
             If Resp IsNot Nothing Then Resp.Close()
