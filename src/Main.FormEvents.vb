@@ -6,7 +6,7 @@ Partial Public Class Main
 
 #Region "Form-Events"
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             If IsBeta Then
                 IntAppName = "w2b_beta"
@@ -133,7 +133,7 @@ Partial Public Class Main
                             End If
                         Case "err"
                             ' Only "0" to "10" are taken. Any other value keeps the index 3 set in
-                            ' Form1_Load.
+                            ' Main_Load.
                             Select Case tmpArr(1)
                                 Case "0"
                                     ErrorTolleranz.SelectedIndex = 0

@@ -367,7 +367,7 @@ Partial Public Class Main
         StatTxtTimer.Enabled = False
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles AddURL2Reihe.Click
+    Private Sub AddURL2Reihe_Click(sender As Object, e As EventArgs) Handles AddURL2Reihe.Click
         ' Empty text and a single space are rejected. Other whitespace passes.
         If Turl.Text = Nothing Or Turl.Text = " " Then
             MsgBox("Bitte eine URL eingeben!", MsgBoxStyle.Exclamation, PrgName)
