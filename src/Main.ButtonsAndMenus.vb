@@ -33,16 +33,16 @@ Partial Public Class Main
 
             ' Index 6 is saved here because the Split below replaces the whole array. It is
             ' written back after the preview loads.
-            Dim InternWelche As Integer = CType(WebCamStrings(6), Integer)
+            Dim MinIntvTemp As Integer = CType(WebCamStrings(6), Integer)
 
-            Dim Webcamstufe As String = HTTPStringGet(GSON_Weblinks(2), "v=" & AppVersInfo & "&id=url&url=" & URLEncode(Turl.Text), ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)
+            Dim CamDetails As String = HTTPStringGet(GSON_Weblinks(2), "v=" & AppVersInfo & "&id=url&url=" & URLEncode(Turl.Text), ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)
 
             Dim ImgData As Byte()
 
             ' This branch also runs on an empty reply, because VB treats "" = Nothing as true. All
             ' eight fields 0 to 7 are filled so readers of WebCamStrings get a full record. The
             ' image is then fetched straight from the entered URL instead of a thumbnail.
-            If Webcamstufe = Nothing Then
+            If CamDetails = Nothing Then
                 WebCamStrings(0) = "Kein Titel gefunden"
                 WebCamStrings(1) =
                     "Diese Webcam wurde leider nicht in der Webcamsammlung gefunden." & vbNewLine & vbNewLine &
@@ -60,7 +60,7 @@ Partial Public Class Main
                                                             False, True)
             Else
                 ' The reply is semicolon-separated. Field 2 and field 7 feed GetThumbUrl.
-                WebCamStrings = Webcamstufe.Split(";"c)
+                WebCamStrings = CamDetails.Split(";"c)
 
                 ImgData = HTTPGetFileStream(GetThumbUrl(WebCamStrings(2), WebCamStrings(7)), Nothing, AuthCheck,
                                                         AuthUsername, AuthPassword, ProxyUsername, ProxyPassword,
@@ -88,7 +88,7 @@ Partial Public Class Main
 
             ' Restores the value saved above, overriding whatever the server reply or the fallback
             ' put in field 6.
-            WebCamStrings(6) = CStr(InternWelche)
+            WebCamStrings(6) = CStr(MinIntvTemp)
         Catch ex As Exception
             MsgBox(ex.Message & Environment.NewLine & Environment.NewLine & "Fehlercode 10", MsgBoxStyle.Critical, PrgName)
 

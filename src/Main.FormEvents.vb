@@ -370,7 +370,7 @@ Partial Public Class Main
                 Exit Sub
             End If
 
-            ReDim VglWbCmReige(0)
+            ReDim VglWbCmReihe(0)
 
             'http:// prüfen
             Dim HttpCount As Byte = 0

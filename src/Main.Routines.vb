@@ -11,8 +11,8 @@ Partial Public Class Main
     '### Speicherfunktion 1.4.0 ###
     '##############################
     Private Sub SaveConfig()
-        Dim PreEncryptUID As String = "dk8(83ol123!-ad+*DEc"
-        Dim PostEncDKey As String = "5Hf43368Kg5f3C3dF9-7dD9!"
+        Dim SaveCrypt As String = "dk8(83ol123!-ad+*DEc"
+        Dim ProxyCrypt As String = "5Hf43368Kg5f3C3dF9-7dD9!"
 
         Dim CSet_URL As String = Nothing
         Dim CSet_Reihe As String = Nothing
@@ -69,14 +69,14 @@ Partial Public Class Main
         If ResetErrOnOk = True Then CSet_ServerErr = "true" Else CSet_ServerErr = "false"
 
         Try
-            CSet_AuthPw = AddIn.EncrypString(AddIn.GetPcUID(PreEncryptUID), CSet_AuthPw).Replace("=", "!!<>!!")
+            CSet_AuthPw = AddIn.EncrypString(AddIn.GetPcUID(SaveCrypt), CSet_AuthPw).Replace("=", "!!<>!!")
         Catch ex As Exception
-            CSet_AuthPw = AddIn.EncrypString(PreEncryptUID, CSet_AuthPw).Replace("=", "!!<>!!")
+            CSet_AuthPw = AddIn.EncrypString(SaveCrypt, CSet_AuthPw).Replace("=", "!!<>!!")
         End Try
         Try
-            CSet_ProxyPW = AddIn.EncrypString(AddIn.GetPcUID(PostEncDKey), CSet_ProxyPW).Replace("=", "!!<>!!")
+            CSet_ProxyPW = AddIn.EncrypString(AddIn.GetPcUID(ProxyCrypt), CSet_ProxyPW).Replace("=", "!!<>!!")
         Catch ex As Exception
-            CSet_ProxyPW = AddIn.EncrypString(PostEncDKey, CSet_ProxyPW).Replace("=", "!!<>!!")
+            CSet_ProxyPW = AddIn.EncrypString(ProxyCrypt, CSet_ProxyPW).Replace("=", "!!<>!!")
         End Try
 
         CSetStr = _
@@ -227,18 +227,18 @@ Partial Public Class Main
 
             Dim VglListComplete As Boolean = True
             For Each VglSerie In WbCaReihe.Items
-                If Not VglWbCmReige.Contains(CStr(VglSerie)) Then VglListComplete = False
+                If Not VglWbCmReihe.Contains(CStr(VglSerie)) Then VglListComplete = False
             Next
 
             If Not VglListComplete = True Then
                 Dim LowestIntval As Integer = 0
                 Dim TempIntVal As Integer = 0
 
-                ReDim VglWbCmReige(0 To (WbCaReihe.Items.Count) - 1)
+                ReDim VglWbCmReihe(0 To (WbCaReihe.Items.Count) - 1)
 
-                For I As Integer = 0 To VglWbCmReige.Length - 1
+                For I As Integer = 0 To VglWbCmReihe.Length - 1
                     TempIntVal = CheckURLInDB(WbCaReihe.Items.Item(I))
-                    VglWbCmReige(I) = WbCaReihe.Items.Item(I)
+                    VglWbCmReihe(I) = WbCaReihe.Items.Item(I)
                     If TempIntVal > LowestIntval Then LowestIntval = TempIntVal
                 Next
 

@@ -129,7 +129,7 @@ Partial Public Class Main
                     If WbCmReiheZufall.Checked Then
                         Dim Randomizer As New Random
                         Dim RD As Integer
-                        Dim RdSaft As Boolean = False 'Checker-Boolean
+                        Dim RdFound As Boolean = False 'Checker-Boolean
                         ' Random mode. With more than one entry, the loop repeats until it picks
                         ' an index other than the last one, so the same camera never comes twice
                         ' in a row. The loop always ends, because at least one other index exists.
@@ -137,10 +137,10 @@ Partial Public Class Main
                             Do 'Zufallsgenerator, welcher sicherstellt, dass die Auswahl anders ist als beim letzten Mal
                                 RD = Randomizer.Next(0, WbCaReihe.Items.Count) 'Es können doppelte Bilder vorkommen, doch sicher ist sicher ;-)
                                 If RD <> ReiheCount Then 'Doppelte Bilder in random Reihenfolge können nicht ausgeschlossen werden,
-                                    RdSaft = True 'da wenn 1 Bild in Reihe ist, der Generator immer 0 ausspuckt
+                                    RdFound = True 'da wenn 1 Bild in Reihe ist, der Generator immer 0 ausspuckt
                                     ReiheCount = RD
                                 End If
-                            Loop Until RdSaft = True 'Wenn alles OK, raus
+                            Loop Until RdFound = True 'Wenn alles OK, raus
                         Else
                             ' With a single entry there is nothing to vary, so index 0 is always
                             ' taken. ReiheCount holds the last index used in random mode but the
@@ -196,12 +196,12 @@ Partial Public Class Main
                     End Try
                 Loop Until DeleteSuccess
 
-                Dim rBda As Byte() = NetWeb.HTTPGetFileStream(FName, Nothing, AuthCheck, AuthUsername, AuthPassword, ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, False, True)
+                Dim PicData As Byte() = NetWeb.HTTPGetFileStream(FName, Nothing, AuthCheck, AuthUsername, AuthPassword, ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, False, True)
                 ' A Nothing result is turned into an exception so that it goes through the same
                 ' error tolerance as any other failure.
-                If rBda Is Nothing Then Throw New Exception("Webcambild kann nicht heruntergeladen werden!")
+                If PicData Is Nothing Then Throw New Exception("Webcambild kann nicht heruntergeladen werden!")
                 ' The file must be complete on disk before BGchange, which receives only the path.
-                File.WriteAllBytes(PicDestPath, rBda)
+                File.WriteAllBytes(PicDestPath, PicData)
                 BGchange(PicDestPath) 'Bild als Desktophintergrund verwenden
 
                 ' The completed handler shows this URL in the tray tooltip.
@@ -286,8 +286,8 @@ Partial Public Class Main
             Dim listBox As ListBox = DirectCast(sender, ListBox)
             ' Right-click selects the entry under the cursor before the context menu opens.
             ' IndexFromPoint gives -1 over empty space, which leaves the selection unchanged.
-            Dim project As Point = listBox.PointToClient(Cursor.Position)
-            Dim selection As Integer = listBox.IndexFromPoint(project)
+            Dim ClickPoint As Point = listBox.PointToClient(Cursor.Position)
+            Dim selection As Integer = listBox.IndexFromPoint(ClickPoint)
             If selection >= 0 Then
                 listBox.SelectedIndex = selection
             End If
@@ -420,24 +420,24 @@ Partial Public Class Main
         If Not WbCaReihe.SelectedItem = Nothing Then
             Dim SelectedIt As String = WbCaReihe.SelectedItem
             Dim SelectedInd = WbCaReihe.SelectedIndex
-            Dim IsFestangepinn = SelectedInd - 1
+            Dim NewInd = SelectedInd - 1
             ' The top entry is removed and inserted again at index 0, so it stays in place.
-            If IsFestangepinn < 0 Then IsFestangepinn = SelectedInd
+            If NewInd < 0 Then NewInd = SelectedInd
             WbCaReihe.Items.Remove(SelectedIt)
-            WbCaReihe.Items.Insert(IsFestangepinn, SelectedIt)
-            If Not WbCaReihe.Items.Count = 0 Then WbCaReihe.SelectedIndex = IsFestangepinn
+            WbCaReihe.Items.Insert(NewInd, SelectedIt)
+            If Not WbCaReihe.Items.Count = 0 Then WbCaReihe.SelectedIndex = NewInd
         End If
     End Sub
 
     Private Sub ReiheDWN_Click(sender As Object, e As EventArgs) Handles ReiheDWN.Click
         If Not WbCaReihe.SelectedItem = Nothing Then
             Dim SelectedIt As String = WbCaReihe.SelectedItem
-            Dim IsFestangepinn = WbCaReihe.SelectedIndex + 1
+            Dim NewInd = WbCaReihe.SelectedIndex + 1
             ' The bottom entry is not moved.
-            If IsFestangepinn <= WbCaReihe.Items.Count - 1 Then
+            If NewInd <= WbCaReihe.Items.Count - 1 Then
                 WbCaReihe.Items.Remove(SelectedIt)
-                WbCaReihe.Items.Insert(IsFestangepinn, SelectedIt)
-                WbCaReihe.SelectedIndex = IsFestangepinn
+                WbCaReihe.Items.Insert(NewInd, SelectedIt)
+                WbCaReihe.SelectedIndex = NewInd
             End If
         End If
     End Sub
@@ -459,15 +459,15 @@ Partial Public Class Main
             If WbCaReihe.SelectedIndex = -1 Then Exit Sub
             If ServerAv Then
                 ChangeStatusText("Lade Webcamdetails...", True, True)
-                ' The rating in field 6 is kept and written back after WebCamStrings is refilled
-                ' below.
-                Dim RatingTemp As Integer = WebCamStrings(6)
+                ' The minimum interval in field 6 is kept and written back after WebCamStrings is
+                ' refilled below.
+                Dim MinIntvTemp As Integer = WebCamStrings(6)
                 Dim ThumbData As Stream
-                Dim fRtnW As String = NetWeb.HTTPStringGet(GSON_Weblinks(2), "v=" & AppVersInfo & "&id=url&url=" & NetWeb.URLEncode(WbCaReihe.SelectedItem), ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)
+                Dim CamDetails As String = NetWeb.HTTPStringGet(GSON_Weblinks(2), "v=" & AppVersInfo & "&id=url&url=" & NetWeb.URLEncode(WbCaReihe.SelectedItem), ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)
                 Dim RemData As Byte()
                 ' An empty reply means the URL is not in the collection. Fields 0 to 6 are then
                 ' filled locally, and field 7 keeps its earlier value.
-                If fRtnW = Nothing Then 'URL nicht auf Server
+                If CamDetails = Nothing Then 'URL nicht auf Server
                     WebCamStrings(0) = "Kein Titel gefunden"
                     WebCamStrings(1) = "Diese Webcam wurde leider nicht in der Webcamsammlung gefunden." & vbCrLf & vbCrLf & "Daher ist keine Beschreibung verfügbar!"
                     ' Without collection data, the preview downloads the full image from the queue
@@ -479,7 +479,7 @@ Partial Public Class Main
                     WebCamStrings(6) = "0"
                     RemData = NetWeb.HTTPGetFileStream(WebCamStrings(2), Nothing, AuthCheck, AuthUsername, AuthPassword, ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, False, True)
                 Else
-                    WebCamStrings = fRtnW.Split(";"c)
+                    WebCamStrings = CamDetails.Split(";"c)
                     RemData = NetWeb.HTTPGetFileStream(GetThumbUrl(WebCamStrings(2), WebCamStrings(7)), Nothing, AuthCheck, AuthUsername, AuthPassword, ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, False, True)
                 End If
                 If RemData Is Nothing Then Throw New Exception("Webcambild kann nicht heruntergeladen werden!")
@@ -491,7 +491,7 @@ Partial Public Class Main
                 Else
                     CamInfoForm.Show()
                 End If
-                WebCamStrings(6) = RatingTemp
+                WebCamStrings(6) = MinIntvTemp
                 ClearStatusText()
             Else
                 ChangeStatusText("Nicht möglich! Server nicht erreichbar!", True, False)

@@ -24,7 +24,7 @@ Partial Public Class Main
     Private ExitNoSave As Boolean = False
     Private RestartApp As Boolean = False
     Private StartCloneArgs As String = Nothing
-    Private VglWbCmReige(0) As String
+    Private VglWbCmReihe(0) As String
     Private ReiheCount As Integer = 0
     Private ErrTol As Integer = 1
     Private DwlWorkerRunning As Boolean = False
