@@ -31,14 +31,14 @@ Public Class NetWeb
 					End If
 					Dim CheckupH As String = H.DownloadString(Vars.GSON_Weblinks(3) & "?a=" & AppName & "&v=" & AppVers)
 					H.Dispose()
-					Dim DLL As New Process
+					Dim Browser As New Process
 					' Only the exact reply "true" counts as an update; any other text returns "0".
 					If CheckupH = "true" Then
 						If OpenBrowser = True Then
 							If MsgBox("Eine neue Version ist verfügbar!" & vbCrLf & vbCrLf & "Jetzt herunterladen?", MsgBoxStyle.YesNo, AppDisplayName) = vbYes Then
-								DLL.StartInfo.FileName = WebAddress
-								DLL.StartInfo.WindowStyle = ProcessWindowStyle.Normal
-								DLL.Start()
+								Browser.StartInfo.FileName = WebAddress
+								Browser.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+								Browser.Start()
 								Return "2"
 							Else
 								Return "1"
@@ -64,7 +64,7 @@ Public Class NetWeb
 	''' Failures return "ERR/" plus the exception message instead of throwing, so callers must check
 	''' that prefix.
 	''' </summary>
-	Public Shared Function HTTPStringPost(WebAddress As String, Vars As String, ProxyU As String, ProxyP As String, ProxyS As String, ProxyAn As Boolean, ProxySy As Boolean, ForceDispose As Boolean) As Object
+	Public Shared Function HTTPStringPost(WebAddress As String, Query As String, ProxyU As String, ProxyP As String, ProxyS As String, ProxyAn As Boolean, ProxySy As Boolean, ForceDispose As Boolean) As Object
 		Try
 			Dim Web As New WebClient
 			Dim Ncred As NetworkCredential = New NetworkCredential
@@ -73,7 +73,7 @@ Public Class NetWeb
 			Web.Headers.Add("User-Agent", "W2B")
 			Web.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
 			' The global UseSystemProxy setting overrides the proxy arguments.
-			If Global.W2BRecoded.Vars.UseSystemProxy = True Then
+			If Vars.UseSystemProxy = True Then
 				Web.Proxy = System.Net.WebRequest.GetSystemWebProxy()
 			Else
 				' Anonymous proxy access sends empty credentials.
@@ -81,7 +81,7 @@ Public Class NetWeb
 					Ncred.UserName = ""
 					Ncred.Password = ""
 				Else
-					Ncred.UserName = Global.W2BRecoded.Vars.ProxyUsername
+					Ncred.UserName = Vars.ProxyUsername
 					If ProxyP <> Nothing Then
 						Ncred.Password = ProxyP
 					End If
@@ -94,32 +94,32 @@ Public Class NetWeb
 				Web.Proxy = WebProxy
 			End If
 			If ForceDispose = True Then Web.Dispose()
-			Return Web.UploadString(WebAddress, Vars)
+			Return Web.UploadString(WebAddress, Query)
 		Catch ex As Exception
-			AddIn.WriteLog("HTTPPost:" & WebAddress & " | " & Vars & vbCrLf & ex.ToString)
+			AddIn.WriteLog("HTTPPost:" & WebAddress & " | " & Query & vbCrLf & ex.ToString)
 			Return "ERR/" & ex.Message
 		End Try
 	End Function
-	Public Shared Function HTTPStringGet(WebAddress As String, Vars As String, ProxyU As String, ProxyP As String, ProxyS As String, ProxyAn As Boolean, ProxySy As Boolean, ForceDispose As Boolean) As Object
+	Public Shared Function HTTPStringGet(WebAddress As String, Query As String, ProxyU As String, ProxyP As String, ProxyS As String, ProxyAn As Boolean, ProxySy As Boolean, ForceDispose As Boolean) As Object
 		Try
 			Dim Web As New WebClient
 			Dim Ncred As NetworkCredential = New NetworkCredential
 			Dim WebProxy = New WebProxy
 			Dim FullWebAddress As String = WebAddress
-			' Null or empty Vars leaves the address without a "?".
-			If Vars <> Nothing Then
-				FullWebAddress += "?" + Vars
+			' Null or empty Query leaves the address without a "?".
+			If Query <> Nothing Then
+				FullWebAddress += "?" + Query
 			End If
 			Web.Headers.Clear()
 			Web.Headers.Add("User-Agent", "W2B")
-			If Global.W2BRecoded.Vars.UseSystemProxy = True Then
+			If Vars.UseSystemProxy = True Then
 				Web.Proxy = System.Net.WebRequest.GetSystemWebProxy()
 			Else
 				If ProxyAn = True Then
 					Ncred.UserName = ""
 					Ncred.Password = ""
 				Else
-					Ncred.UserName = Global.W2BRecoded.Vars.ProxyUsername
+					Ncred.UserName = Vars.ProxyUsername
 					If ProxyP <> Nothing Then
 						Ncred.Password = ProxyP
 					End If
@@ -132,32 +132,32 @@ Public Class NetWeb
 			If ForceDispose = True Then Web.Dispose()
 			Return Web.DownloadString(FullWebAddress)
 		Catch ex As Exception
-			AddIn.WriteLog("HTTPGet:" & WebAddress & " | " & Vars & vbCrLf & ex.ToString)
+			AddIn.WriteLog("HTTPGet:" & WebAddress & " | " & Query & vbCrLf & ex.ToString)
 			Return "ERR/" & ex.Message
 		End Try
 	End Function
 	''' <summary>
 	''' Returns Nothing on any failure rather than an error string.
 	''' </summary>
-	Public Shared Function HTTPGetFileStream(WebAddress As String, Vars As String, Auth As Boolean, AuthU As String, AuthP As String, ProxyU As String, ProxyP As String, ProxyS As String, ProxyAn As Boolean, ProxySy As Boolean, ForceDispose As Boolean) As Byte()
+	Public Shared Function HTTPGetFileStream(WebAddress As String, Query As String, Auth As Boolean, AuthU As String, AuthP As String, ProxyU As String, ProxyP As String, ProxyS As String, ProxyAn As Boolean, ProxySy As Boolean, ForceDispose As Boolean) As Byte()
 		Try
 			Dim Web As New WebClient
 			Dim Ncred As NetworkCredential = New NetworkCredential
 			Dim WebProxy = New WebProxy
 			Dim FullWebAddress As String = WebAddress
-			If Vars <> Nothing Then
-				FullWebAddress += "?" + Vars
+			If Query <> Nothing Then
+				FullWebAddress += "?" + Query
 			End If
 			Web.Headers.Clear()
 			Web.Headers.Add("User-Agent", "W2B")
-			If Global.W2BRecoded.Vars.UseSystemProxy = True Then
+			If Vars.UseSystemProxy = True Then
 				Web.Proxy = System.Net.WebRequest.GetSystemWebProxy()
 			Else
 				If ProxyAn = True Then
 					Ncred.UserName = ""
 					Ncred.Password = ""
 				Else
-					Ncred.UserName = Global.W2BRecoded.Vars.ProxyUsername
+					Ncred.UserName = Vars.ProxyUsername
 					If ProxyP <> Nothing Then
 						Ncred.Password = ProxyP
 					End If
@@ -173,7 +173,7 @@ Public Class NetWeb
 			If ForceDispose = True Then Web.Dispose()
 			Return Web.DownloadData(FullWebAddress)
 		Catch ex As Exception
-			AddIn.WriteLog("HTTPFile:" & WebAddress & " | " & Vars & vbCrLf & ex.ToString)
+			AddIn.WriteLog("HTTPFile:" & WebAddress & " | " & Query & vbCrLf & ex.ToString)
 			Return Nothing
 		End Try
 	End Function
