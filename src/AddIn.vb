@@ -115,19 +115,19 @@ Public Class AddIn
         If CD.ShowDialog() <> DialogResult.OK Then Return Nothing
 
         ' Each channel is padded to two digits, so R=255, G=8, B=0 gives "#FF0800".
-        Dim bHex As String = Hex(CD.Color.B)
-        If bHex = "0" Then bHex = "00"
-        If bHex.Length < 2 Then bHex = "0" & bHex
+        Dim BlueHex As String = Hex(CD.Color.B)
+        If BlueHex = "0" Then BlueHex = "00"
+        If BlueHex.Length < 2 Then BlueHex = "0" & BlueHex
 
-        Dim bGex As String = Hex(CD.Color.G)
-        If bGex = "0" Then bGex = "00"
-        If bGex.Length < 2 Then bGex = "0" & bGex
+        Dim GreenHex As String = Hex(CD.Color.G)
+        If GreenHex = "0" Then GreenHex = "00"
+        If GreenHex.Length < 2 Then GreenHex = "0" & GreenHex
 
-        Dim bRex As String = Hex(CD.Color.R)
-        If bRex = "0" Then bRex = "00"
-        If bRex.Length < 2 Then bRex = "0" & bRex
+        Dim RedHex As String = Hex(CD.Color.R)
+        If RedHex = "0" Then RedHex = "00"
+        If RedHex.Length < 2 Then RedHex = "0" & RedHex
 
-        Return "#" & bRex & bGex & bHex
+        Return "#" & RedHex & GreenHex & BlueHex
     End Function
 
 
@@ -135,15 +135,15 @@ Public Class AddIn
     ''' Returns Base64 of IV plus ciphertext. The IV is new on every call, so the same text encrypts
     ''' differently each time.
     ''' </summary>
-    Public Shared Function EncrypString(ByVal EncrypKey As String, ByVal PlainText As String)
+    Public Shared Function EncryptString(ByVal EncryptKey As String, ByVal PlainText As String)
         'Rijndael-Verschlüsselungsalgo
         Dim RM As New RijndaelManaged
 
         'Zu verschlüsselnden Key per MD5 generieren!
         Dim oMD5 As New MD5CryptoServiceProvider
-        ' The MD5 digest is 16 bytes, so the Rijndael key is 128 bits. DecrypString derives the
+        ' The MD5 digest is 16 bytes, so the Rijndael key is 128 bits. DecryptString derives the
         ' key the same way, and both must stay in step.
-        Dim EncKey() As Byte = oMD5.ComputeHash(Encoding.UTF8.GetBytes(EncrypKey))
+        Dim EncKey() As Byte = oMD5.ComputeHash(Encoding.UTF8.GetBytes(EncryptKey))
         oMD5.Clear()
 
         'Key setzen
@@ -159,7 +159,7 @@ Public Class AddIn
         Dim ms As New MemoryStream
 
         ' The IV goes out unencrypted ahead of the ciphertext, giving the layout IV(16) +
-        ' ciphertext. DecrypString reads its first 16 bytes back as the IV.
+        ' ciphertext. DecryptString reads its first 16 bytes back as the IV.
         ms.Write(IV, 0, IV.Length)
 
         'Verschlüsseln vorbereiten
@@ -179,7 +179,7 @@ Public Class AddIn
     ''' There is no Try here, so errors from bad Base64, a wrong key or damaged data reach the
     ''' caller.
     ''' </summary>
-    Public Shared Function DecrypString(ByVal EncrypKey As String, ByVal EncrypedString As String)
+    Public Shared Function DecryptString(ByVal EncryptKey As String, ByVal EncryptedString As String)
 
         'Rijdael-Entschlüsselungsalgo
         Dim RM As New RijndaelManaged
@@ -189,11 +189,11 @@ Public Class AddIn
 
         'Zu entschlüsselnden Key per MD5 generieren!
         Dim oMD5 As New MD5CryptoServiceProvider
-        Dim EncKey() As Byte = oMD5.ComputeHash(Encoding.UTF8.GetBytes(EncrypKey))
+        Dim EncKey() As Byte = oMD5.ComputeHash(Encoding.UTF8.GetBytes(EncryptKey))
         oMD5.Clear()
 
         'Base64-Daten gleich entschlüsseln!
-        Dim Data() As Byte = Convert.FromBase64String(EncrypedString)
+        Dim Data() As Byte = Convert.FromBase64String(EncryptedString)
 
         'Memory Stream und IV auslesen!
         Dim ms As New MemoryStream(Data)
@@ -212,7 +212,7 @@ Public Class AddIn
         Dim DecedBytes(ms.Length - IVSize) As Byte
         Dim DecedSize As Integer = CS.Read(DecedBytes, 0, DecedBytes.Length)
 
-        DecrypString = Encoding.UTF8.GetString(DecedBytes, 0, DecedSize)
+        DecryptString = Encoding.UTF8.GetString(DecedBytes, 0, DecedSize)
     End Function
 
     Public Shared Sub WriteLog(ByVal Msg As String)

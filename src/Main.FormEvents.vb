@@ -111,10 +111,10 @@ Partial Public Class Main
                             ' itself. If both fail, the field is left empty and PwLoadErr is set.
                             ' A decrypted value of exactly "-1" also clears the field.
                             Try
-                                decPassword = AddIn.DecrypString(AddIn.GetPcUID(SaveCrypt), tmpArr(1))
+                                decPassword = AddIn.DecryptString(AddIn.GetPcUID(SaveCrypt), tmpArr(1))
                             Catch ex As System.Exception
                                 Try
-                                    decPassword = AddIn.DecrypString(SaveCrypt, tmpArr(1))
+                                    decPassword = AddIn.DecryptString(SaveCrypt, tmpArr(1))
                                 Catch ex2 As System.Exception
                                     decPassword = "-1"
                                     PwLoadErr = True
@@ -167,10 +167,10 @@ Partial Public Class Main
                             Dim decPassword = Nothing
                             ' Same two-step decryption as authpw, using ProxyCrypt.
                             Try
-                                decPassword = (AddIn.DecrypString(AddIn.GetPcUID(ProxyCrypt), tmpArr(1)))
+                                decPassword = (AddIn.DecryptString(AddIn.GetPcUID(ProxyCrypt), tmpArr(1)))
                             Catch ex As System.Exception
                                 Try
-                                    decPassword = (AddIn.DecrypString(ProxyCrypt, tmpArr(1)))
+                                    decPassword = (AddIn.DecryptString(ProxyCrypt, tmpArr(1)))
                                 Catch ex2 As System.Exception
                                     decPassword = "-1"
                                     PwLoadErr = True

@@ -69,14 +69,14 @@ Partial Public Class Main
         If ResetErrOnOk = True Then CSet_ServerErr = "true" Else CSet_ServerErr = "false"
 
         Try
-            CSet_AuthPw = AddIn.EncrypString(AddIn.GetPcUID(SaveCrypt), CSet_AuthPw).Replace("=", "!!<>!!")
+            CSet_AuthPw = AddIn.EncryptString(AddIn.GetPcUID(SaveCrypt), CSet_AuthPw).Replace("=", "!!<>!!")
         Catch ex As Exception
-            CSet_AuthPw = AddIn.EncrypString(SaveCrypt, CSet_AuthPw).Replace("=", "!!<>!!")
+            CSet_AuthPw = AddIn.EncryptString(SaveCrypt, CSet_AuthPw).Replace("=", "!!<>!!")
         End Try
         Try
-            CSet_ProxyPW = AddIn.EncrypString(AddIn.GetPcUID(ProxyCrypt), CSet_ProxyPW).Replace("=", "!!<>!!")
+            CSet_ProxyPW = AddIn.EncryptString(AddIn.GetPcUID(ProxyCrypt), CSet_ProxyPW).Replace("=", "!!<>!!")
         Catch ex As Exception
-            CSet_ProxyPW = AddIn.EncrypString(ProxyCrypt, CSet_ProxyPW).Replace("=", "!!<>!!")
+            CSet_ProxyPW = AddIn.EncryptString(ProxyCrypt, CSet_ProxyPW).Replace("=", "!!<>!!")
         End Try
 
         CSetStr = _
@@ -494,16 +494,16 @@ Partial Public Class Main
         Try
             SRAWmodules = NetWeb.HTTPStringGet(GSON_Weblinks(3), "a=" & IntAppName & "&v=fts", ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)
             If SRAWmodules.StartsWith("ERR/") Then Throw New Exception
-            File.WriteAllText(ModuleFilePath, AddIn.EncrypString(DecKey, SRAWmodules))
+            File.WriteAllText(ModuleFilePath, AddIn.EncryptString(DecKey, SRAWmodules))
         Catch ex As Exception
             If File.Exists(ModuleFilePath) = True Then
                 SRAWmodules = File.ReadAllText(ModuleFilePath)
 
                 Try
-                    SRAWmodules = AddIn.DecrypString(DecKey, SRAWmodules)
+                    SRAWmodules = AddIn.DecryptString(DecKey, SRAWmodules)
                 Catch ex1 As Exception
                     Try
-                        SRAWmodules = AddIn.DecrypString(DecrypKeyPC, SRAWmodules)
+                        SRAWmodules = AddIn.DecryptString(DecrypKeyPC, SRAWmodules)
                     Catch ex2 As Exception
                         Exit Sub
                     End Try

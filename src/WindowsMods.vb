@@ -28,12 +28,12 @@ Public Class WindowsMods
 			' name "App.lnk".
 			Dim sFolder As String = sLinkFile.Substring(0, sLinkFile.LastIndexOf("\"))
 			Dim sName As String = sLinkFile.Substring(sLinkFile.LastIndexOf("\") + 1)
-			Dim sDesktop As Short
-			sDesktop = FreeFile()
+			Dim FileNum As Short
+			FileNum = FreeFile()
 			' Creates an empty file, or truncates an existing one, so the shell can find an item
 			' to turn into a link.
-			FileOpen(sDesktop, sLinkFile, OpenMode.Output)
-			FileClose(sDesktop)
+			FileOpen(FileNum, sLinkFile, OpenMode.Output)
+			FileClose(FileNum)
 			Placed = True
 			Dim Link As Shell32.ShellLinkObject
 			Link = wsh.NameSpace(sFolder).Items.Item(sName).GetLink

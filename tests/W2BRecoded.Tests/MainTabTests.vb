@@ -45,7 +45,7 @@ Public Class MainTabTests
     <Fact>
     Public Sub StartLoadsConfigAndSeries()
         Ui.Run(Sub()
-                   Dim pw = AddIn.EncrypString(AddIn.GetPcUID("dk8(83ol123!-ad+*DEc"), "geheimes Passwort")
+                   Dim pw = AddIn.EncryptString(AddIn.GetPcUID("dk8(83ol123!-ad+*DEc"), "geheimes Passwort")
                    Dim m = Ui.NewMain(String.Join(vbCrLf, "x=33", "y=44", "url=" & Cam & "alex.jpg", "intv=12", "auth=true", "authuser=w2b",
                                                   "authpw=" & pw, "err=5", "closequest=false", "camseries=false", "random=true", "serverav=false",
                                                   "code=" & HafenCode, "dwlfolder=/tmp/w2b-config.jpg", "reseterronok=true"),
