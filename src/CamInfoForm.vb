@@ -20,13 +20,13 @@ Public Class CamInfoForm
             ' "0" in this field means there is no operator logo.
             If WebCamStrings(4) <> "0" Then
 
-                Dim picstream As Byte() = NetWeb.HTTPGetFileStream(WebCamStrings(4), Nothing, AuthCheck, AuthUsername, AuthPassword, ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, False, True)
+                Dim picData As Byte() = NetWeb.HTTPGetFileStream(WebCamStrings(4), Nothing, AuthCheck, AuthUsername, AuthPassword, ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, False, True)
                 ' A Nothing result means the download failed; throwing sends it to the catch
                 ' below, which reports error code 10.1.
-                If picstream Is Nothing Then
+                If picData Is Nothing Then
                     Throw New System.Exception("Webcambild kann nicht heruntergeladen werden!")
                 End If
-                Dim stream As New IO.MemoryStream(picstream)
+                Dim stream As New IO.MemoryStream(picData)
                 BetrLogo.Image = New Bitmap(Image.FromStream(stream))
                 stream.Dispose()
 

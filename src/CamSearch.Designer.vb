@@ -29,7 +29,7 @@ Partial Class CamSearch
         Me.Preview = New System.Windows.Forms.PictureBox()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.Cland = New System.Windows.Forms.ComboBox()
-        Me.Ccountry = New System.Windows.Forms.ComboBox()
+        Me.Cgebiet = New System.Windows.Forms.ComboBox()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.Label3 = New System.Windows.Forms.Label()
@@ -99,15 +99,15 @@ Partial Class CamSearch
         Me.Cland.Size = New System.Drawing.Size(204, 21)
         Me.Cland.TabIndex = 6
         '
-        'Ccountry
+        'Cgebiet
         '
-        Me.Ccountry.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Ccountry.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.Ccountry.FormattingEnabled = True
-        Me.Ccountry.Location = New System.Drawing.Point(466, 304)
-        Me.Ccountry.Name = "Ccountry"
-        Me.Ccountry.Size = New System.Drawing.Size(204, 21)
-        Me.Ccountry.TabIndex = 7
+        Me.Cgebiet.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Cgebiet.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Cgebiet.FormattingEnabled = True
+        Me.Cgebiet.Location = New System.Drawing.Point(466, 304)
+        Me.Cgebiet.Name = "Cgebiet"
+        Me.Cgebiet.Size = New System.Drawing.Size(204, 21)
+        Me.Cgebiet.TabIndex = 7
         '
         'Label1
         '
@@ -147,7 +147,7 @@ Partial Class CamSearch
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.Ccountry)
+        Me.Controls.Add(Me.Cgebiet)
         Me.Controls.Add(Me.Cland)
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.Cams)
@@ -170,7 +170,7 @@ Partial Class CamSearch
     Friend WithEvents Preview As System.Windows.Forms.PictureBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents Cland As System.Windows.Forms.ComboBox
-    Friend WithEvents Ccountry As System.Windows.Forms.ComboBox
+    Friend WithEvents Cgebiet As System.Windows.Forms.ComboBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label

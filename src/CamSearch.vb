@@ -7,7 +7,7 @@ Public Class CamSearch
 
     Private Sub CamSearch_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim Laender As New List(Of String)
-        Dim Kontinente As New List(Of String)
+        Dim Gebiete As New List(Of String)
         For Each Element In Main.Cams.Items
             ' An item without a comma throws here, because field 1 is always read.
             Dim aktelement() As String = Element.ToString.Split(",")
@@ -16,24 +16,24 @@ Public Class CamSearch
             End If
             ' Mid from position 2 drops the first character of the second field, e.g. " Y" becomes
             ' "Y".
-            If (Kontinente.Contains(Mid(aktelement(1), 2)) = False) Then
-                Kontinente.Add(Mid(aktelement(1), 2))
+            If (Gebiete.Contains(Mid(aktelement(1), 2)) = False) Then
+                Gebiete.Add(Mid(aktelement(1), 2))
             End If
         Next
         Laender.Sort()
-        Kontinente.Sort()
+        Gebiete.Sort()
         ' "Alle" is inserted after sorting so it stays at index 0, which Button1_Click treats as
         ' no filter.
         Laender.Insert(0, "Alle")
-        Kontinente.Insert(0, "Alle")
+        Gebiete.Insert(0, "Alle")
         For Each l In Laender
             Cland.Items.Add(l)
         Next
-        For Each k In Kontinente
-            Ccountry.Items.Add(k)
+        For Each g In Gebiete
+            Cgebiet.Items.Add(g)
         Next
         Cland.SelectedIndex = 0
-        Ccountry.SelectedIndex = 0
+        Cgebiet.SelectedIndex = 0
     End Sub
 
     ''' <summary>
@@ -48,8 +48,8 @@ Public Class CamSearch
         Dim akt(count) As String
         Dim cl As String = Cland.SelectedItem
         cl = cl.ToLower
-        Dim cc As String = Ccountry.SelectedItem
-        cc = cc.ToLower
+        Dim cg As String = Cgebiet.SelectedItem
+        cg = cg.ToLower
         Dim s As String = Tsearch.Text
         s = s.ToLower
         Cams.Items.Clear()
@@ -73,10 +73,10 @@ Public Class CamSearch
             Next
         End If
 
-        If (cc <> Nothing And Ccountry.SelectedIndex <> 0) Then
+        If (cg <> Nothing And Cgebiet.SelectedIndex <> 0) Then
             For i = 0 To count
                 If (haupt(i) <> Nothing) Then
-                    If (haupt(i).Contains(cc)) Then
+                    If (haupt(i).Contains(cg)) Then
                         akt(i) = haupt(i)
                     End If
                 End If

@@ -181,7 +181,7 @@ Public Class NetWeb
 		Try
 			' Returns "1" even when offline and nothing was sent; the server reply is not used.
 			If My.Computer.Network.IsAvailable = True Then
-				InternalFunctions.IgnoreCertVal()
+				InternalFunctions.SetCertCheck()
 				Dim wc As New WebClient
 				wc.Proxy = System.Net.WebRequest.GetSystemWebProxy()
 				wc.Headers.Add("Content-Type", "application/x-www-form-urlencoded")

@@ -190,15 +190,15 @@ Public Class CollectionTests
                    Dim s = Forms.CamSearch
                    Assert.True(Ui.WaitFor(Function() Vars.CamSearchShown))
                    Assert.Equal({"Alle", "Deutschland", "Österreich", "Schweiz"}, s.Cland.Items.Cast(Of String))
-                   Assert.Equal({"Alle", "Berlin", "Hamburg", "Salzburg", "Wien", "Zürich"}, s.Ccountry.Items.Cast(Of String))
+                   Assert.Equal({"Alle", "Berlin", "Hamburg", "Salzburg", "Wien", "Zürich"}, s.Cgebiet.Items.Cast(Of String))
                    s.Cland.SelectedItem = "Österreich"
                    s.Button1.PerformClick()
                    Assert.Equal(2, s.Cams.Items.Count)
-                   s.Ccountry.SelectedItem = "Wien"
+                   s.Cgebiet.SelectedItem = "Wien"
                    s.Button1.PerformClick()
                    Assert.Equal("Österreich, Wien, Stephansplatz", Assert.Single(s.Cams.Items))
                    s.Cland.SelectedIndex = 0
-                   s.Ccountry.SelectedIndex = 0
+                   s.Cgebiet.SelectedIndex = 0
                    s.Tsearch.Text = "HAFEN"
                    Ui.Raise(s.Tsearch, "OnKeyDown", New KeyEventArgs(Keys.Enter))
                    Assert.Equal("Deutschland, Hamburg, Hafen", Assert.Single(s.Cams.Items))
