@@ -489,8 +489,8 @@ Partial Public Class Main
     Public Sub GetSetEnabledFeatures()
         Dim SRAWmodules As String = ""
         Dim ModuleFilePath As String = AppDataPath & "\fts.w2b"
-        Dim DecrypKeyPC As String = "7616cb4b34a81faF99058f434151705a8b4RRad304b59433D86c932285FKNDLe9bfad5fa84289a493b149f9b19dfd54KK4bd62C10d969eb1cf261fVB1055df74d929f19ec531e05"
-        Dim DecKey As String = GetPcUID(DecrypKeyPC)
+        Dim DecryptKeyPC As String = "7616cb4b34a81faF99058f434151705a8b4RRad304b59433D86c932285FKNDLe9bfad5fa84289a493b149f9b19dfd54KK4bd62C10d969eb1cf261fVB1055df74d929f19ec531e05"
+        Dim DecKey As String = GetPcUID(DecryptKeyPC)
         Try
             SRAWmodules = NetWeb.HTTPStringGet(GSON_Weblinks(3), "a=" & IntAppName & "&v=fts", ProxyUsername, ProxyPassword, ProxyAdresse, ProxyAnonym, UseSystemProxy, True)
             If SRAWmodules.StartsWith("ERR/") Then Throw New Exception
@@ -503,7 +503,7 @@ Partial Public Class Main
                     SRAWmodules = AddIn.DecryptString(DecKey, SRAWmodules)
                 Catch ex1 As Exception
                     Try
-                        SRAWmodules = AddIn.DecryptString(DecrypKeyPC, SRAWmodules)
+                        SRAWmodules = AddIn.DecryptString(DecryptKeyPC, SRAWmodules)
                     Catch ex2 As Exception
                         Exit Sub
                     End Try

@@ -114,7 +114,7 @@ Public Class MainTabTests
     Public Sub StartSetsWebcamAsBackgroundAndStopEnablesGui()
         Ui.Run(Sub()
                    Dim m = NewMain()
-                   ' Issue 6: an address without http:// gets it on Start.
+                   ' An address without http:// gets it on Start.
                    StartCam(m, Cam.Substring("http://".Length) & "alex.jpg")
                    Assert.Equal(Cam & "alex.jpg", m.Turl.Text)
                    Using img = Drawing.Image.FromFile(m.TxtDwlFolder.Text)
